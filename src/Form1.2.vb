@@ -16,7 +16,7 @@ Partial Public Class Form1
     ''' Every slot up to Max_Choix is checked, not only the n_choix in use, because parts beyond the
     ''' current count can still hold images.
     ''' </summary>
-    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         'ATTENTION à bien disposer de toutes les ressources (méthode DISPOSE)...
         For i As Integer = 1 To Max_Choix
             If Vignettes(i).ImageGrosse IsNot Nothing Then
@@ -40,7 +40,7 @@ Partial Public Class Form1
     End Sub
 
     '-------------------------------------------------------------------------
-    Private Sub Form1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Form1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         ButtonMemoire.Text = GetMemoireDispo()
 
 
@@ -60,7 +60,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub Form1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Form1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDoubleClick
 
         Dim n_part As Integer = PointeurDansPart(e.X, e.Y)
         Dim n_part_BON As Integer
@@ -95,7 +95,7 @@ Partial Public Class Form1
 
 
     '--------------------------------------------------------------------------------
-    Private Sub Form1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Form1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
 
@@ -112,13 +112,13 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Form1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Form1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseClick
         ' Any click on the form itself sets Escape, which ends both waiting loops of an image
         ' move. The image is then left where PBox currently sits.
         Escape = True
     End Sub
 
-    Private Sub Form1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Form1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         'le mainform n'est modifiable que si on n'est pas en mode INSERTION_IMAGE 
         'dans ce mode seul le labelImagePetite doit etre actif
         If PBox.Visible = False Then
@@ -406,7 +406,7 @@ Partial Public Class Form1
 
                 ' Image.FromFile keeps the file open until the image is disposed. The Dispose
                 ' calls on replace, delete and close are what release it.
-                tmpImage = Image.FromFile(OpenFileDialogImage.FileName) 'nécessite la GDI+ --> ne pas oublier
+                tmpImage = Drawing.Image.FromFile(OpenFileDialogImage.FileName) 'nécessite la GDI+ --> ne pas oublier
                 If tmpImage IsNot Nothing Then
                     'l'image a pu être chargée:
                     Vignettes(n_part).ImageName = OpenFileDialogImage.FileName

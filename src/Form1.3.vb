@@ -69,11 +69,11 @@ Partial Public Class Form1
     End Sub
 
     Private Sub BoxRINF_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BoxRINF.TextChanged
-        If Me.BoxRINF.Text <> "" Then
+        If Me.BoxRINF.Text.Trim <> "" Then
             ' Writing Text here raises TextChanged again, and the second pass finds the value
             ' already within 0 to 100.
-            If CSng(Me.BoxRINF.Text) > 100 Then Me.BoxRINF.Text = "100"
-            If CSng(Me.BoxRINF.Text) < 0 Then Me.BoxRINF.Text = "0"
+            If Val(Me.BoxRINF.Text) > 100 Then Me.BoxRINF.Text = "100"
+            If Val(Me.BoxRINF.Text) < 0 Then Me.BoxRINF.Text = "0"
         End If
         modif = True
         PicName = ""
@@ -105,7 +105,7 @@ Partial Public Class Form1
 
     Private Sub BoxTailleLettres_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BoxTailleLettres.TextChanged
         ' An emptied box becomes "1", so Taille_Lettres is never taken from an empty string.
-        If Me.BoxTailleLettres.Text.Length = 0 Then Me.BoxTailleLettres.Text = "1"
+        If Me.BoxTailleLettres.Text.Trim.Length = 0 Then Me.BoxTailleLettres.Text = "1"
         ' Only values above 100 are cut back to 99; a typed 100 is kept, although the buttons stop
         ' at 99.
         If Val(Me.BoxTailleLettres.Text) > 100 Then Me.BoxTailleLettres.Text = "99"

@@ -210,7 +210,7 @@ Partial Public Class Form1
         End If
         ' The radius and corners must be set before the sub-drawings below, which read them. Fills
         ' come before lines so borders stay visible, and vignettes come last so they sit on top.
-        If BoxRINF.Text <> "" Then
+        If BoxRINF.Text.Trim <> "" Then
             ' BoxRINF holds the inner radius as a percentage of rSUP180: 25 with rSUP180 = 80
             ' gives 20. This field is also read by PointeurDansPart, so hit testing follows the
             ' last drawing.

@@ -22,7 +22,7 @@ Partial Public Class Form1
             MyBrush.Dispose()
         End If
         '---------------Choix de taille pour le cercle intérieur éventuel---------------------
-        If BoxRINF.Text <> "" Then rINF360 = CSng(BoxRINF.Text) * rSUP360 / 100 Else rINF360 = 0
+        If BoxRINF.Text.Trim <> "" Then rINF360 = CSng(BoxRINF.Text) * rSUP360 / 100 Else rINF360 = 0
         ' rINF360 must be set from BoxRINF before these calls, since parts, lines and texts all
         ' read it. An empty box gives 0 and a full disc. Example: 30 with rSUP360 = 200 gives an
         ' inner radius of 60. Lines are drawn after the fills so the fills do not cover them.

@@ -201,6 +201,112 @@ Partial Public Class Form1
 
 #End Region
 
+    Public Sub New()
+        'Ce que lisent les gestionnaires TextChanged appelés par InitializeComponent doit être prêt avant lui
+        Max_Choix = 150
+        ReDim Portions(Max_Choix)
+        ReDim Vignettes(Max_Choix)
+        For i As Integer = 0 To Max_Choix
+            'parts blanches, textes noirs centrés, pas d'image
+            Portions(i) = New Part("", "", Color.Black, Color.White, "MOY", 0, True, 0.5F)
+            Vignettes(i) = New Thumb(0, 0, Nothing, Nothing, 0.0F, 0.0R, "", True, False, False)
+        Next
+
+        'les 48 couleurs de base de la boîte de couleurs (B, R, G, numéro)
+        '1er COULEUR
+        CP11 = New CouleurPerso(128, 255, 128, 11)
+        CP12 = New CouleurPerso(128, 255, 255, 12)
+        CP13 = New CouleurPerso(128, 128, 255, 13)
+        CP14 = New CouleurPerso(128, 0, 255, 14)
+        CP15 = New CouleurPerso(255, 128, 255, 15)
+        CP16 = New CouleurPerso(255, 0, 128, 16)
+        CP17 = New CouleurPerso(192, 255, 128, 17)
+        CP18 = New CouleurPerso(255, 255, 128, 18)
+        '2ème COULEUR
+        CP21 = New CouleurPerso(0, 255, 0, 21)
+        CP22 = New CouleurPerso(0, 255, 255, 22)
+        CP23 = New CouleurPerso(0, 128, 255, 23)
+        CP24 = New CouleurPerso(64, 0, 255, 24)
+        CP25 = New CouleurPerso(255, 0, 255, 25)
+        CP26 = New CouleurPerso(192, 0, 128, 26)
+        CP27 = New CouleurPerso(192, 128, 128, 27)
+        CP28 = New CouleurPerso(255, 255, 0, 28)
+        '3ème COULEUR
+        CP31 = New CouleurPerso(64, 128, 64, 31)
+        CP32 = New CouleurPerso(64, 255, 128, 32)
+        CP33 = New CouleurPerso(0, 0, 255, 33)
+        CP34 = New CouleurPerso(128, 0, 128, 34)
+        CP35 = New CouleurPerso(128, 0, 64, 35)
+        CP36 = New CouleurPerso(255, 128, 128, 36)
+        CP37 = New CouleurPerso(64, 128, 0, 37)
+        CP38 = New CouleurPerso(128, 255, 0, 38)
+        '4ème COULEUR
+        CP41 = New CouleurPerso(0, 128, 0, 41)
+        CP42 = New CouleurPerso(0, 255, 128, 42)
+        CP43 = New CouleurPerso(0, 0, 128, 43)
+        CP44 = New CouleurPerso(64, 0, 128, 44)
+        CP45 = New CouleurPerso(255, 0, 0, 45)
+        CP46 = New CouleurPerso(160, 0, 0, 46)
+        CP47 = New CouleurPerso(128, 128, 0, 47)
+        CP48 = New CouleurPerso(255, 128, 0, 48)
+        '5ème COULEUR
+        CP51 = New CouleurPerso(0, 64, 0, 51)
+        CP52 = New CouleurPerso(0, 128, 64, 52)
+        CP53 = New CouleurPerso(0, 0, 64, 53)
+        CP54 = New CouleurPerso(64, 0, 64, 54)
+        CP55 = New CouleurPerso(128, 0, 0, 55)
+        CP56 = New CouleurPerso(64, 0, 0, 56)
+        CP57 = New CouleurPerso(64, 64, 0, 57)
+        CP58 = New CouleurPerso(128, 64, 0, 58)
+        '6ème COULEUR
+        CP61 = New CouleurPerso(0, 0, 0, 61)
+        CP62 = New CouleurPerso(0, 128, 128, 62)
+        CP63 = New CouleurPerso(64, 128, 128, 63)
+        CP64 = New CouleurPerso(128, 128, 128, 64)
+        CP65 = New CouleurPerso(128, 64, 128, 65)
+        CP66 = New CouleurPerso(192, 192, 192, 66)
+        CP67 = New CouleurPerso(64, 64, 0, 67)
+        CP68 = New CouleurPerso(255, 255, 255, 68)
+        Tableau_Couleurs = New CouleurPerso() {CP11, CP12, CP13, CP14, CP15, CP16, CP17, CP18, CP21, CP22, CP23, CP24, CP25, CP26, CP27, CP28, CP31, CP32, CP33, CP34, CP35, CP36, CP37, CP38, CP41, CP42, CP43, CP44, CP45, CP46, CP47, CP48, CP51, CP52, CP53, CP54, CP55, CP56, CP57, CP58, CP61, CP62, CP63, CP64, CP65, CP66, CP67, CP68}
+
+        Couleur_Titre = Color.Black
+        Taille_Titre = 24
+        Titre_Imprime = ""
+        MyPen1 = New Pen(Color.Black, 1)
+        MyPen2 = New Pen(Color.Black, 2)
+
+        'mise en page d'après la zone de travail de l'écran : boutons et titre en haut, dessin dessous
+        SystemParametersInfo(SPI_GETWORKAREA, 0, WA, 0)
+        B_Offset = 150
+        Ligne_Horiz = WA.Bottom - WA.Top - 80
+        rSUP180 = Math.Min(Ligne_Horiz - B_Offset, (WA.Right - WA.Left) / 2 - 40)
+        Centre_Dessin180 = New Point((WA.Right - WA.Left) \ 2, Ligne_Horiz)
+        rSUP360 = (Ligne_Horiz - B_Offset) / 2
+        Centre_Dessin360 = New Point((WA.Right - WA.Left) \ 2, CInt(Ligne_Horiz - rSUP360))
+
+        'impression
+        pd = New Printing.PrintDocument
+        AddHandler pd.PrintPage, AddressOf Me.pd_PrintPage
+        ppd = New PrintPreviewDialog
+        ppd.Document = pd
+        PS_standard = New Printing.PageSettings
+        PS_perso = New Printing.PageSettings
+
+        InitializeComponent()
+    End Sub
+
+    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        CadreX = Val(Form2.BoxEspHoriz.Text)
+        CadreY = Val(Form2.BoxEspVert.Text)
+        TitreX = Val(Form2.BoxTitreHoriz.Text)
+        TitreY = Val(Form2.BoxTitreVert.Text)
+        ChargePref()
+        SetTooltipForm1()
+        SetTooltipForm2()
+        PBox.Visible = False 'le PBox ne sert qu'au déplacement d'une image
+        ActualiseTitre()
+    End Sub
+
     'Form remplace la méthode Dispose pour nettoyer la liste des composants.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
