@@ -534,7 +534,7 @@ Partial Public Class Form1
                 ' decide the Axial flag.
                 val1 = CSng(resultat)
                 'On modifie l'angle de l'image à imprimer
-                Vignettes(n_part).AngleRot = Val(resultat)
+                Vignettes(n_part).AngleRot = val1
                 'Redéfinition de la petite image qui pourra être rapetissée puis tournée pour les angles >90°
                 ActualiseImagePetite(n_part)
                 'Si l'angle saisi est égal à l'angle "tangentiel" de la part alors on définit automatiquement

@@ -146,7 +146,7 @@ Partial Public Class Form1
         ' Any printer name other than this exact text is treated as an available printer.
         If ImpGfx And pd.PrinterSettings.PrinterName <> "L'imprimante par défaut n'est pas définie." Then
             ' transformation coord réelles->imprimante
-            mg = pd.PrinterSettings.CreateMeasurementGraphics(True)
+            Try : mg = pd.PrinterSettings.CreateMeasurementGraphics(True) : Catch ex As NotImplementedException : End Try
             If mg IsNot Nothing Then
                 ' The bitmap takes its resolution from mg, which is the printer's when printing
                 ' and the screen's otherwise.

@@ -175,11 +175,11 @@ Partial Public Class Form1
         NewX0 = NewX0bmp * Math.Cos(angrad) + NewY0bmp * Math.Sin(angrad)
         NewY0 = -NewX0bmp * Math.Sin(angrad) + NewY0bmp * Math.Cos(angrad)
         If pd.PrinterSettings.PrinterName <> "L'imprimante par défaut n'est pas définie." Then ' l'imprimante par défaut existe
-            Gr_ro2 = pd.PrinterSettings.CreateMeasurementGraphics(True) ' initialise a l'échelle unitaire réel
+            Try : Gr_ro2 = pd.PrinterSettings.CreateMeasurementGraphics(True) : Catch ex As NotImplementedException : End Try ' initialise a l'échelle unitaire réel
         End If
         If Gr_ro2 IsNot Nothing Then
             ' A bitmap built from a Graphics takes that device's resolution. The result thus
-            ' carries the printer's DPI, or the screen's when no default printer is found.
+            ' carries the printer's DPI, or the screen's when no default printer gives one.
             Im_rot = New Bitmap(CoteBmp, CoteBmp, Gr_ro2)
         Else
             Gr_ro2 = Me.CreateGraphics ' si erreur d'imprimante...
