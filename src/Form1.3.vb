@@ -345,6 +345,98 @@ Partial Public Class Form1
         End If
     End Sub
 
+    Private Sub ButtonChargerPlanche_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonChargerPlanche.Click
+        Dim i, n, p As Integer
+        Dim Charger() As String
+        Dim sPart() As String
+        Dim Pref(14) As String
+        'On prépare une structure vierge pour RAZ: 
+        Dim ThumbBlanc As Thumb = New Thumb(0, 0, Nothing, Nothing, 0.0F, 0.0R, "", True, False, False)
+
+        If OpenFileDialogTexte.ShowDialog = Windows.Forms.DialogResult.OK Then
+            ' Le fichier est lu par position, comme ButtonSauverPlanche_Click l'a écrit
+            Charger = File.ReadAllLines(OpenFileDialogTexte.FileName)
+            n = CInt(Charger(0))
+
+            'les images de la planche actuelle sont libérées
+            For i = 1 To Max_Choix
+                If Vignettes(i).ImageGrosse IsNot Nothing Then Vignettes(i).ImageGrosse.Dispose()
+                If Vignettes(i).ImagePetite IsNot Nothing Then Vignettes(i).ImagePetite.Dispose()
+                Vignettes(i) = ThumbBlanc
+            Next
+
+            'les préférences (mêmes lignes que le fichier .prf)
+            Array.Copy(Charger, 4 + n, Pref, 0, 15)
+            ChargePref(Pref)
+
+            Me.BoxNombre.Text = Charger(0)
+            Titre_Imprime = Charger(1)
+            Me.BoxRINF.Text = Charger(2)     'rayon cercle inférieur
+            Me.BoxTailleLettres.Text = Charger(3)      'taille des caractères
+            For i = 1 To n
+                Portions(i).Choix1 = Charger(3 + i)   ' les noms choisis pour les parts
+            Next
+            Couleur_Titre = LitCouleur(Charger(4 + n + 15).Split(":"c), 1)
+
+            ' Chaque ligne porte le numéro de sa part (ordre inverse dans le sens horaire)
+            For i = 1 To n
+                sPart = Charger(4 + n + 15 + i).Split(":"c)
+                Portions(CInt(sPart(1))).Couleur = LitCouleur(sPart, 2)
+                sPart = Charger(4 + n + 15 + n + i).Split(":"c)
+                Portions(CInt(sPart(1))).Fond = LitCouleur(sPart, 2)
+                sPart = Charger(4 + n + 15 + 2 * n + i).Split(":"c)
+                Portions(CInt(sPart(1))).Centrage = sPart(2)
+                sPart = Charger(4 + n + 15 + 3 * n + i).Split(":"c)
+                Portions(CInt(sPart(1))).Marge = CInt(sPart(2))
+                sPart = Charger(4 + n + 15 + 4 * n + i).Split(New Char() {":"c}, 3)
+                Portions(CInt(sPart(1))).Choix2 = sPart(2)
+                sPart = Charger(4 + n + 15 + 5 * n + i).Split(":"c)
+                Portions(CInt(sPart(1))).LigneUnique = (sPart(2) = "OUI")
+                sPart = Charger(4 + n + 15 + 6 * n + i).Split(":"c)
+                Portions(CInt(sPart(1))).CoeffAngleSéparation = CSng(sPart(2))
+            Next
+            sPart = Charger(4 + n + 16 + 8 * n).Split(":"c)
+            Taille_Titre = CInt(sPart(1))
+
+            ' Les images en dernier, pour que les boîtes ne les replacent pas : une ligne vide = pas d'image
+            For i = 1 To n
+                If Charger(4 + n + 15 + 7 * n + i) <> "" Then
+                    ' IMAGE:p:X:Y:Coeff:AngleRot:chemin:TRUE|FALSE, le chemin peut contenir des ":"
+                    sPart = Charger(4 + n + 15 + 7 * n + i).Split(":"c)
+                    p = CInt(sPart(1))
+                    Vignettes(p).Pos = New Point(CInt(sPart(2)), CInt(sPart(3)))
+                    Vignettes(p).Coeff = CSng(sPart(4))
+                    Vignettes(p).AngleRot = CDbl(sPart(5))
+                    Vignettes(p).ImageName = String.Join(":", sPart, 6, sPart.Length - 7)
+                    Vignettes(p).Ancrage = (sPart(sPart.Length - 1) = "TRUE")
+                    ' CalculeImageVignette affiche lui-même le message d'erreur
+                    If Not CalculeImageVignette(p) Then Vignettes(p) = ThumbBlanc
+                End If
+            Next
+
+            PlancheName = Path.GetFileName(OpenFileDialogTexte.FileName)
+            PicName = ""
+            modif = False
+
+            If Form2.CheckBoxConfirmation.Checked Then
+                System.Windows.Forms.MessageBox.Show("Le fichier a été chargé : " & OpenFileDialogTexte.FileName & "  (fichier TEXTE au format TXT)  ")
+            End If
+
+            ActualiseTitre()
+        End If
+    End Sub
+
+    Private Function LitCouleur(ByVal sPart() As String, ByVal k As Integer) As Color
+        ' sPart(k) est le numéro d'une couleur standard ou "Personnalisée", suivi alors de R, G et B
+        Dim c As Color
+        If sPart(k) = "Personnalisée" Then
+            c = Color.FromArgb(255, CInt(sPart(k + 1)), CInt(sPart(k + 2)), CInt(sPart(k + 3)))
+        Else
+            CodeVersCouleurStandard(CInt(sPart(k)), c)
+        End If
+        Return c
+    End Function
+
     Private Sub ButtonIntitules_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonIntitules.Click
         Dim monTronc As String
         Dim elemP As Integer

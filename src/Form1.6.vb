@@ -211,16 +211,16 @@ Partial Public Class Form1
         File.WriteAllLines(f, T)
     End Sub
 
-    Private Sub ChargePref()
+    Private Sub ChargePref(Optional ByVal T() As String = Nothing)
+        ' T : les 15 lignes de préférences d'une planche chargée, sinon le fichier .prf est lu
         Dim f As String
-        Dim T() As String
         Dim sPart(2) As String
 
         f = Path.GetFullPath(Application.ExecutablePath)
         f = Path.ChangeExtension(f, "prf")
 
-        If File.Exists(f) Then
-            T = File.ReadAllLines(f)
+        If T IsNot Nothing OrElse File.Exists(f) Then
+            If T Is Nothing Then T = File.ReadAllLines(f)
 
             ' At least 15 lines are required. SauvePref writes T(0) to T(15), and T(15) is never
             ' set, so the file has 16 lines. Lines are read by position, so their order must match
