@@ -10,6 +10,10 @@ Public Class BoardTests
     Public Sub J1_start_shows_the_half_disc_of_five_parts()
         Ui.Run(Sub()
                    Dim f = Demarre()
+                   Dim fin = Date.Now.AddSeconds(5)
+                   While f.Width < Screen.PrimaryScreen.WorkingArea.Width AndAlso Date.Now < fin
+                       Application.DoEvents()
+                   End While
                    Assert.True(f.Width >= Screen.PrimaryScreen.WorkingArea.Width)
                    Assert.Equal(5, Champ(Of Integer)("n_choix"))
                    Assert.Contains(" MO ", f.ButtonMemoire.Text)
