@@ -6,7 +6,7 @@ Imports Xunit
 Public Class FileTests
 
     ''' <summary>A board whose parts differ, with one image in part 3, in clockwise order on a full disc.</summary>
-    Private Shared Sub Prepare(png As String)
+    Private Shared Sub Prepare()
         Dim f = Demarre()
         Prefs.CheckBox360.Checked = True
         Prefs.CheckBoxCadre.Checked = True
@@ -25,8 +25,10 @@ Public Class FileTests
         Menu(Milieu(3), f.ToolStripMenuItemAncrage)
     End Sub
 
-    Private Shared ReadOnly Reponses As Func(Of String, Action(Of Form)()) =
-        Function(png) {Saisie("Planche d'essai"), Couleur(Color.FromArgb(10, 20, 30)), Saisie("33"), Fichier(png), Saisie("12,5")}
+    ''' <summary>The dialogs that Prepare opens, answered.</summary>
+    Private Shared Function Reponses(png As String) As Action(Of Form)()
+        Return {Saisie("Planche d'essai"), Couleur(Color.FromArgb(10, 20, 30)), Saisie("33"), Fichier(png), Saisie("12,5")}
+    End Function
 
     <Fact>
     Public Sub J11_J12_a_saved_board_comes_back_whole()
@@ -36,7 +38,7 @@ Public Class FileTests
         Dim f As Form1 = Nothing
         Dim avant As Form1.Thumb
         Ui.Run(Sub()
-                   Prepare(png)
+                   Prepare()
                    f = Courant
                    avant = Vignette(3)
                    f.ButtonSauverPlanche.PerformClick()
@@ -90,7 +92,7 @@ Public Class FileTests
         Dim txt = Path.Combine(Path.GetTempPath(), "planche-absente.txt")
         File.Delete(txt)
         Ui.Run(Sub()
-                   Prepare(png)
+                   Prepare()
                    Courant.ButtonSauverPlanche.PerformClick()
                    File.Delete(png)
                    Demarre().ButtonChargerPlanche.PerformClick()
