@@ -95,7 +95,7 @@ Partial Public Class Form1
 
     Private Sub ButtonMoinsTailleLettres_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonMoinsTailleLettres.Click
 
-        If Val(Me.BoxTailleLettres.Text) > 0 Then
+        If Val(Me.BoxTailleLettres.Text) > 1 Then
             Me.BoxTailleLettres.Text = Val(Me.BoxTailleLettres.Text) - 1
             modif = True
         End If

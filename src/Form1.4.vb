@@ -307,7 +307,7 @@ Partial Public Class Form1
                 rINF180, 0, -180)
         End If
         ' Adds the lower half of the inner circle (sweep +180 from 0) to complete it.
-        If Form2.CheckBoxCercleinf.Checked Then
+        If Form2.CheckBoxCercleinf.Checked And rINF180 <> 0 Then
             g.DrawArc(Pen1, XX + k * CoinArcInf.X, YY + k * CoinArcInf.Y, k * 2 * rINF180, k * 2 * _
                 rINF180, 0, 180)
         End If

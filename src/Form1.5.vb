@@ -140,7 +140,7 @@ Partial Public Class Form1
                         End Select
                         x2 = Centre_Dessin360.X + R_Lettre * Math.Cos(angle2)           'calcul des coordonnées du point de la seconde ligne éventuelle
                         y2 = Centre_Dessin360.Y - R_Lettre * Math.Sin(angle2)           'donc calcul donc seulement si une seconde ligne existe...
-                        angle -= Math.PI
+                        angle2 -= Math.PI
                     Case Is = True
                         Select Case Portions(j).Centrage
                             Case Is = "MOY"
@@ -176,7 +176,7 @@ Partial Public Class Form1
                             End Select
                             x2 = Centre_Dessin360.X + R_Lettre * Math.Cos(angle1)      'calcul des coordonnées du point de la première ligne
                             y2 = Centre_Dessin360.Y - R_Lettre * Math.Sin(angle1)      'donc calcul donc seulement si une seconde ligne existe...
-                            angle -= Math.PI
+                            angle1 -= Math.PI
                         Case Is = True
                             Select Case Portions(j).Centrage
                                 Case Is = "MOY"

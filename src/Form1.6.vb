@@ -303,12 +303,6 @@ Partial Public Class Form1
                     Form2.CheckBoxCentre.Checked = CBool(IIf(sPart(1) = "OUI", True, False))
                 End If
 
-                ' sauvegarder tout avec la planche
-                sPart = T(11).Split(":"c)
-                If sPart(0) = "SauvegardePrefs" Then
-                    Form2.CheckBoxSauvegardePrefs.Checked = CBool(IIf(sPart(1) = "OUI", True, False))
-                End If
-
                 ' Sens Horaire
                 sPart = T(12).Split(":"c)
                 If sPart(0) = "Sens Horaire" Then
@@ -325,6 +319,12 @@ Partial Public Class Form1
                 sPart = T(14).Split(":"c)
                 If sPart(0) = "Confirmation" Then
                     Form2.CheckBoxConfirmation.Checked = CBool(IIf(sPart(1) = "OUI", True, False))
+                End If
+
+                ' sauvegarder tout avec la planche
+                sPart = T(11).Split(":"c)
+                If sPart(0) = "SauvegardePrefs" Then
+                    Form2.CheckBoxSauvegardePrefs.Checked = CBool(IIf(sPart(1) = "OUI", True, False))
                 End If
 
             End If

@@ -235,7 +235,16 @@ Public Class BoardTests
                    Assert.Equal(11, Champ(Of Integer)("CadreX"))
                    Assert.Equal("Impression PERSO", f.ButtonPrint.Text)
                    Assert.True(f.ToolTip1.Active)
-               End Sub)
+                   ' full disc, text not centrifugal: the line is centred in its part's ring
+                   Prefs.CheckBoxpart90.Checked = False
+                   Souris("MouseDoubleClick", MouseButtons.Left, Milieu(2))
+                   Assert.True(Compte(Dessine(), Milieu(2), 8, Color.Black) > 0)
+                   ' a .prf that does not save the preferences is read back whole, start after start
+                   File.WriteAllLines(Pref, File.ReadAllLines(Pref).Select(Function(l) l.Replace("SauvegardePrefs:OUI", "SauvegardePrefs:NON")))
+                   Demarre(gardePref:=True)
+                   Demarre(gardePref:=True)
+                   Assert.True(Prefs.CheckBox360.Checked)
+               End Sub, Saisie("MMMM"), Clic("Cancel"))
     End Sub
 
     <Fact>
@@ -316,9 +325,15 @@ Public Class BoardTests
                    f.BoxRINF.Text = "0"
                    f.ButtonMoinsRayon.PerformClick()
                    Assert.Equal("0", f.BoxRINF.Text.Trim)
+                   ' the full inner circle at 0 % still paints
+                   Prefs.CheckBoxCercleinf.Checked = True
+                   Dessine()
                    f.BoxTailleLettres.Text = "99"
                    f.ButtonPlusTailleLettres.PerformClick()
                    Assert.Equal(99, Champ(Of Integer)("Taille_Lettres"))
+                   f.BoxTailleLettres.Text = "1"
+                   f.ButtonMoinsTailleLettres.PerformClick()
+                   Assert.Equal(1, Champ(Of Integer)("Taille_Lettres"))
                End Sub)
     End Sub
 
