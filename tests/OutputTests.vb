@@ -100,50 +100,84 @@ Public Class OutputTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub J14_standard_print_leaves_a_pdf_page_with_the_board()
+    ''' <summary>The dark pixels of a PDF page printed since debut, or -1 when none comes within the seconds given.</summary>
+    Private Shared Function PageImprimee(debut As Date, Optional secondes As Integer = 30) As Integer
         Dim dossier = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        Dim debut = Date.Now
-        Ui.Run(Sub() Demarre().ButtonPrint.PerformClick(), Saisie("50"))
         Dim pdf As FileInfo = Nothing
-        While pdf Is Nothing AndAlso Date.Now < debut.AddSeconds(30)
+        Dim fin = Date.Now.AddSeconds(secondes)
+        While pdf Is Nothing AndAlso Date.Now < fin
             Threading.Thread.Sleep(500)
             If Directory.Exists(dossier) Then pdf = New DirectoryInfo(dossier).GetFiles("*.pdf").Where(Function(x) x.LastWriteTime >= debut.AddSeconds(-1)).FirstOrDefault()
         End While
-        Assert.NotNull(pdf)
+        If pdf Is Nothing Then Return -1
         Threading.Thread.Sleep(1000)
-        Dim page = Path.Combine(Path.GetTempPath(), "planche-j14")
+        Dim page = Path.Combine(Path.GetTempPath(), "planche-pdf")
         Process.Start("pdftoppm", "-png -r 20 -singlefile """ & pdf.FullName & """ " & page).WaitForExit()
+        Dim noirs = 0
         Using i As New Bitmap(page & ".png")
-            Dim noirs = 0
             For x = 0 To i.Width - 1
                 For y = 0 To i.Height - 1
                     If i.GetPixel(x, y).GetBrightness() < 0.5 Then noirs += 1
                 Next
             Next
-            Assert.True(noirs > 50)
         End Using
-        ' PERSO: printer, then page, then the preview
+        Return noirs
+    End Function
+
+    ''' <summary>The black pixels of the first page that the preview dialog shows.</summary>
+    Private Shared Function NoirsApercu(d As Form) As Integer
+        Dim controle = CType(d, PrintPreviewDialog).PrintPreviewControl
+        Dim pages = CType(controle.GetType().GetField("page_infos", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(controle), Printing.PreviewPageInfo())
+        Dim page = CType(pages(0).Image, Bitmap)
+        Return Compte(page, New Point(page.Width \ 2, page.Height \ 2), Math.Min(page.Width, page.Height) \ 2 - 1, Color.Black)
+    End Function
+
+    <Fact>
+    Public Sub J14_standard_print_leaves_a_pdf_page_with_the_board_and_perso_prints_from_its_preview()
+        Dim debut = Date.Now
+        Ui.Run(Sub()
+                   Dim f = Demarre()
+                   f.ButtonAperçu.PerformClick()
+                   f.ButtonPrint.PerformClick()
+               End Sub, Pour("coefficient", Saisie("50")), Sub(d) d.Close(), Pour("coefficient", Saisie("50")))
+        Assert.True(PageImprimee(debut) > 50)
+        ' PERSO: printer, then page, then the preview, whose print button prints
+        Dim noirs = 0
+        debut = Date.Now
         Ui.Run(Sub()
                    Prefs.CheckBoxPrintPerso.Checked = True
                    Courant.ButtonPrint.PerformClick()
-                   Assert.Equal({"Print", "Page Setup", "Entrée du coefficient (en %) :", ""}, Vus.Select(Function(v) v.Split("|"c)(0).Trim()))
-               End Sub, Clic("OK"), Clic("OK"), Pour("coefficient", Saisie("100")), Sub(d) d.Close())
+                   Assert.Equal({"Print", "Page Setup", "Entrée du coefficient (en %) :", "", "Entrée du coefficient (en %) :"}, Vus.Select(Function(v) v.Split("|"c)(0).Trim()))
+               End Sub, Clic("OK"), Clic("OK"), Pour("coefficient", Saisie("100")),
+               Sub(d)
+                   noirs = NoirsApercu(d)
+                   Dim barre = d.Controls.OfType(Of ToolBar)().First()
+                   GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(barre, {New ToolBarButtonClickEventArgs(barre.Buttons(0))})
+                   d.Close()
+               End Sub, Pour("coefficient", Saisie("100")))
+        Assert.True(noirs > 100)
+        Assert.True(PageImprimee(debut) > 50)
     End Sub
 
     <Fact>
-    Public Sub J15_preview_draws_its_page_through_pd_PrintPage()
-        Dim page As Bitmap = Nothing
-        Ui.Run(Sub() Demarre().ButtonAperçu.PerformClick(),
-               Pour("coefficient", Saisie("100")),
+    Public Sub J15_preview_draws_its_page_through_pd_PrintPage_also_after_a_print()
+        ' after PERSO's printer and page dialogs, the preview draws the board and prints nothing
+        Dim noirs = 0
+        Dim debut = Date.Now
+        Ui.Run(Sub()
+                   Demarre()
+                   Prefs.CheckBoxPrintPerso.Checked = True
+                   Courant.ButtonPrint.PerformClick()
+                   Courant.ButtonAperçu.PerformClick()
+               End Sub, Clic("OK"), Clic("OK"), Pour("coefficient", Saisie("100")), Sub(d) d.Close(),
+               Pour("coefficient", Saisie("80")),
                Sub(d)
-                   Dim controle = CType(d, PrintPreviewDialog).PrintPreviewControl
-                   Dim pages = CType(controle.GetType().GetField("page_infos", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(controle), Printing.PreviewPageInfo())
-                   page = New Bitmap(pages(0).Image)
+                   noirs = NoirsApercu(d)
                    d.Close()
                End Sub)
-        Assert.Equal(100.0F, Champ(Of Single)("CoeffApercu"))
-        Assert.True(Compte(page, New Point(page.Width \ 2, page.Height \ 2), Math.Min(page.Width, page.Height) \ 2 - 1, Color.Black) > 100)
+        Assert.Equal(80.0F, Champ(Of Single)("CoeffApercu"))
+        Assert.True(noirs > 100)
+        Assert.Equal(-1, PageImprimee(debut, 5))
     End Sub
 
 End Class
