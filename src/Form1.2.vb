@@ -322,8 +322,10 @@ Partial Public Class Form1
         Dim n_part As Integer = PartCliquéeDroit
 
         If n_part <> 0 Then
-            ' Only a repaint follows. modif and PicName are left as they are.
+            ' The board is marked as changed, then repainted. PicName is left as it is.
             Portions(n_part).LigneUnique = Not Portions(n_part).LigneUnique
+            modif = True
+            ActualiseTitre()
             Me.Refresh()   '--> vient du MainForm
             Application.DoEvents()
         Else
@@ -352,7 +354,7 @@ Partial Public Class Form1
                 If tabtab.Length = 2 Then resultat = tabtab(0) & "," & tabtab(1)
 
                 Dim val1 As Single
-                val1 = CSng(resultat)
+                Try : val1 = CSng(resultat) : Catch ex As InvalidCastException : Exit Sub : End Try
                 ' The prompt works in percent and the field is stored as a fraction: 35 becomes
                 ' 0.35.
                 Portions(n_part).CoeffAngleSéparation = val1 / 100.0F
@@ -406,7 +408,7 @@ Partial Public Class Form1
 
                 ' Image.FromFile keeps the file open until the image is disposed. The Dispose
                 ' calls on replace, delete and close are what release it.
-                tmpImage = Drawing.Image.FromFile(OpenFileDialogImage.FileName) 'nécessite la GDI+ --> ne pas oublier
+                Try : tmpImage = Drawing.Image.FromFile(OpenFileDialogImage.FileName) : Catch ex As OutOfMemoryException : End Try 'nécessite la GDI+ --> ne pas oublier
                 If tmpImage IsNot Nothing Then
                     'l'image a pu être chargée:
                     Vignettes(n_part).ImageName = OpenFileDialogImage.FileName
@@ -532,7 +534,7 @@ Partial Public Class Form1
                 Dim val1 As Single
                 ' val1 stays a Single of its own so it can be compared with val0 within 0.001 to
                 ' decide the Axial flag.
-                val1 = CSng(resultat)
+                Try : val1 = CSng(resultat) : Catch ex As InvalidCastException : Exit Sub : End Try
                 'On modifie l'angle de l'image à imprimer
                 Vignettes(n_part).AngleRot = val1
                 'Redéfinition de la petite image qui pourra être rapetissée puis tournée pour les angles >90°
@@ -575,7 +577,7 @@ Partial Public Class Form1
                 If tabtab.Length = 2 Then resultat = tabtab(0) & "," & tabtab(1)
 
                 Dim val1 As Single
-                val1 = CSng(resultat)
+                Try : val1 = CSng(resultat) : Catch ex As InvalidCastException : End Try
                 'On empêche == 0, le min admissible n'est pas nul...
                 If val1 <> 0 Then
                     'On modifie l'échelle de l'image à imprimer

@@ -209,7 +209,7 @@ Partial Public Class Form1
             PicName = cheminExtension
             docPercent = InputBox("Saisissez le pourcentage à appliquer avant de sauvegarder l'image à l'écran : ", "Entrée du coefficient (en %) :", 100)
             If docPercent <> "" Then
-                MyCoeff = CSng(docPercent)
+                Try : MyCoeff = CSng(docPercent) : Catch ex As InvalidCastException : End Try ' text that is not a number stays 0
                 If MyCoeff <> 0 Then
                     ' The percentage becomes a scale factor, for example 50 gives 0.5. Zero is
                     ' refused because it would give an empty image.
@@ -227,10 +227,11 @@ Partial Public Class Form1
                         Mondessin.Dispose()
                     Else
                         System.Windows.Forms.MessageBox.Show("Fichier " & Path.GetFileName(cheminExtension) & " : " & vbCrLf & vbCrLf & "Désolé, ce format d'image m'est inconnu !")
+                        PicName = ""
                     End If
                     Dim MessImage As String
                     MessImage = "Le fichier a été crée : " & PicName & "  (fichier IMAGE au format JPG)  "
-                    If Form2.CheckBoxConfirmation.Checked Then
+                    If Form2.CheckBoxConfirmation.Checked And format IsNot Nothing Then
                         System.Windows.Forms.MessageBox.Show(MessImage)
                     End If
                     ' After saving, only the file name is kept, for the window title.

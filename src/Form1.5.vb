@@ -209,13 +209,13 @@ Partial Public Class Form1
         Dim texte As String = "" 'définit la proportion d'impression des graphes : 100% par défaut ou une valeur saisie
         If APERCU = False Then 'L'impression d'un fichier image sera la copie conforme (à de petites erreurs près) de l'image à l'écran
             ' Cancel or an empty answer returns "", which ends the handler without drawing. Text
-            ' that is not a number fails the conversion to Single.
+            ' that is not a number leaves coeff_reduc at 0 and takes the 0 % message.
             texte = InputBox("Saisissez le pourcentage à appliquer avant d'imprimer l'image à l'écran : ", "Entrée du coefficient (en %) :", 100, 400, 300)
-            coeff_reduc = IIf(texte <> "", texte, 0)
+            Try : coeff_reduc = IIf(texte <> "", texte, 0) : Catch ex As InvalidCastException : End Try
         ElseIf APERCU = True Then
             If COEFFDEMANDE = True Then
                 texte = InputBox("Saisissez le pourcentage à appliquer avant d'imprimer l'image à l'écran : ", "Entrée du coefficient (en %) :", 100, 400, 300)
-                coeff_reduc = IIf(texte <> "", texte, 0)
+                Try : coeff_reduc = IIf(texte <> "", texte, 0) : Catch ex As InvalidCastException : End Try
                 ' A cancelled answer stores 0 and still clears COEFFDEMANDE. Later calls then take
                 ' the 0 % message branch instead of asking again.
                 CoeffApercu = coeff_reduc

@@ -202,6 +202,7 @@ Partial Public Class Form1
         Gr_re.PageUnit = GraphicsUnit.Pixel
         Gr_re.DrawImage(Im_rot, 0, 0, reduc * CoteBmp, reduc * CoteBmp)
         Gr_re.Dispose()
+        Gr_ro2.Dispose()
         Im_rot.Dispose()
         If dispose = True Then
             IM.Dispose()
@@ -244,9 +245,9 @@ Partial Public Class Form1
         bmp = Nothing
 
         If My.Computer.FileSystem.FileExists(Vignettes(n).ImageName) = True Then
-            ' Image.FromFile keeps the file open until the image is disposed, and throws on a file
-            ' it cannot decode.
-            bmp = Drawing.Image.FromFile(Vignettes(n).ImageName) 'charge l'objet bitmap sur le disque 
+            ' Image.FromFile keeps the file open until the image is disposed. A file it cannot
+            ' decode leaves bmp empty, and the message below is shown.
+            Try : bmp = Drawing.Image.FromFile(Vignettes(n).ImageName) : Catch ex As OutOfMemoryException : End Try 'charge l'objet bitmap sur le disque 
             If bmp IsNot Nothing Then ' Au cas ou.....
                 Vignettes(n).ImageGrosse = bmp 'on garde toutes les caractéristiques de l'image de départ
                 Vignettes(n).ImagePetite = SimilitudeImageIMP(bmp, Vignettes(n).Coeff, Vignettes(n).AngleRot, False)

@@ -157,10 +157,12 @@ Public Class BoardTests
                    Assert.Equal(0.125F, Part(2).CoeffAngleSéparation)
                    Menu(Milieu(2), f.ToolStripMenuItemCoeffAngleSeparation)
                    Assert.Equal(0.3F, Part(2).CoeffAngleSéparation)
+                   Menu(Milieu(2), f.ToolStripMenuItemCoeffAngleSeparation)
+                   Assert.Equal(0.3F, Part(2).CoeffAngleSéparation)
                    ' outside every part
                    Souris("MouseDown", MouseButtons.Right, New Point(5, 500))
                    Assert.Contains("Raté", Vus(Vus.Count - 1))
-               End Sub, Couleur(Color.Yellow), Couleur(Color.Blue), Saisie("12"), Saisie("12.5"), Saisie("30"), Clic("OK"))
+               End Sub, Couleur(Color.Yellow), Couleur(Color.Blue), Saisie("12"), Saisie("12.5"), Saisie("30"), Saisie("trente"), Clic("OK"))
     End Sub
 
     <Fact>

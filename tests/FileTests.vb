@@ -101,7 +101,12 @@ Public Class FileTests
                    Assert.Null(Vignette(3).ImageGrosse)
                    Assert.Equal("", Vignette(3).ImageName)
                    Assert.Equal(Color.FromArgb(200, 100, 50).ToArgb(), Part(2).Fond.ToArgb())
-               End Sub, Reponses(png).Concat({Fichier(txt), Fichier(txt), Clic("OK")}).ToArray())
+                   ' a file that is no picture
+                   File.WriteAllText(png, "texte")
+                   Demarre().ButtonChargerPlanche.PerformClick()
+                   Assert.Contains("Impossible de charger l'image", Vus(Vus.Count - 1))
+                   Assert.Null(Vignette(3).ImageGrosse)
+               End Sub, Reponses(png).Concat({Fichier(txt), Fichier(txt), Clic("OK"), Fichier(txt), Clic("OK")}).ToArray())
     End Sub
 
 End Class

@@ -38,7 +38,11 @@ Public Class OutputTests
                    Menu(Milieu(2), f.ToolStripMenuItemOrienter)
                    Assert.Equal(-36.0, Vignette(2).AngleRot)
                    Assert.True(Vignette(2).Axial)
+                   Menu(Milieu(2), f.ToolStripMenuItemOrienter)
+                   Assert.Equal(-36.0, Vignette(2).AngleRot)
                    Dim largeur = Vignette(2).ImagePetite.Width
+                   Menu(Milieu(2), f.ToolStripMenuItemRedimensionner)
+                   Assert.Contains("0% n'est pas une valeur admise", Vus(Vus.Count - 1))
                    Menu(Milieu(2), f.ToolStripMenuItemRedimensionner)
                    Assert.Contains("0% n'est pas une valeur admise", Vus(Vus.Count - 1))
                    Menu(Milieu(2), f.ToolStripMenuItemRedimensionner)
@@ -55,7 +59,7 @@ Public Class OutputTests
                    Menu(Milieu(2), f.ToolStripMenuItemCarteDidentité)
                    Assert.Contains(png, Vus(Vus.Count - 1))
                    Assert.Contains("Ancrage de l'image : OUI", Vus(Vus.Count - 1))
-               End Sub, Fichier(png), Saisie("-36"), Saisie("0"), Clic("OK"), Saisie("50"), Clic("OK"))
+               End Sub, Fichier(png), Saisie("-36"), Saisie("droit"), Saisie("0"), Clic("OK"), Saisie("moitié"), Clic("OK"), Saisie("50"), Clic("OK"))
         Ui.Run(Sub()
                    ' moved by dragging the picture box
                    Dim avant = Vignette(2).Pos
@@ -70,7 +74,12 @@ Public Class OutputTests
                    Assert.Null(Vignette(2).ImageGrosse)
                    Menu(Milieu(2), f.ToolStripMenuItemSupprimerLimage)
                    Assert.Contains("Cette part n'a pas d'image à supprimer", Vus(Vus.Count - 1))
-               End Sub, Clic("OK"), Clic("OK"))
+                   ' a file that is no picture
+                   File.WriteAllText(png, "texte")
+                   Menu(Milieu(2), f.ToolStripMenuItemInsererImage)
+                   Assert.Contains("Impossible de charger l'image", Vus(Vus.Count - 1))
+                   Assert.Null(Vignette(2).ImageGrosse)
+               End Sub, Clic("OK"), Clic("OK"), Fichier(png), Clic("OK"))
     End Sub
 
     <Fact>
@@ -85,8 +94,10 @@ Public Class OutputTests
                    f.ButtonSaveImage.PerformClick()
                    Assert.Contains("0% n'est pas une valeur admise", Vus(Vus.Count - 1))
                    f.ButtonSaveImage.PerformClick()
+                   Assert.Contains("0% n'est pas une valeur admise", Vus(Vus.Count - 1))
+                   f.ButtonSaveImage.PerformClick()
                    Assert.Contains("ce format d'image m'est inconnu", Vus(Vus.Count - 1))
-               End Sub, Fichier(png), Saisie("50"), Fichier(bmp), Saisie("25"), Fichier(bmp & "0.bmp"), Saisie("0"), Clic("OK"),
+               End Sub, Fichier(png), Saisie("50"), Fichier(bmp), Saisie("25"), Fichier(bmp & "0.bmp"), Saisie("0"), Clic("OK"), Fichier(bmp & "0.bmp"), Saisie("50 %"), Clic("OK"),
                Fichier(Path.Combine(Path.GetTempPath(), "planche-j13.xyz")), Saisie("100"), Clic("OK"))
         Dim ecran = Screen.PrimaryScreen.Bounds.Size
         Using i = Image.FromFile(png)
@@ -178,6 +189,8 @@ Public Class OutputTests
         Assert.Equal(80.0F, Champ(Of Single)("CoeffApercu"))
         Assert.True(noirs > 100)
         Assert.Equal(-1, PageImprimee(debut, 5))
+        Ui.Run(Sub() Courant.ButtonAperçu.PerformClick(), Pour("coefficient", Saisie("quatre-vingts")), Pour("0%", Clic("OK")), Sub(d) d.Close())
+        Assert.Equal(0.0F, Champ(Of Single)("CoeffApercu"))
     End Sub
 
 End Class

@@ -69,7 +69,7 @@ Public Module Ui
     Private Sub Repondre(sender As Object, e As EventArgs)
         For Each f As Form In Application.OpenForms
             Dim titre As String = Nothing
-            If Reponses.Count > 0 AndAlso Titres.TryGetValue(Reponses.Peek(), titre) AndAlso Not f.Text.Contains(titre) Then Continue For
+            If Reponses.Count > 0 AndAlso Titres.TryGetValue(Reponses.Peek(), titre) AndAlso Not (f.Text & TexteDe(f)).Contains(titre) Then Continue For
             If f.Modal AndAlso f.Visible AndAlso Not Traites.Contains(f) Then
                 ' answered at the next tick, once its modal loop runs
                 If Not Apercus.Contains(f) Then Apercus.Add(f) : Exit For
@@ -115,7 +115,7 @@ Public Module Ui
         Return l
     End Function
 
-    ''' <summary>An answer kept for the dialog whose title holds this text.</summary>
+    ''' <summary>An answer kept for the dialog whose title or text holds this text.</summary>
     Public Function Pour(titre As String, reponse As Action(Of Form)) As Action(Of Form)
         Titres(reponse) = titre
         Return reponse
