@@ -204,7 +204,7 @@ Partial Public Class Form1
         Dim monGraph As Graphics = Nothing
         ' An empty result means no file was chosen and nothing is done. After the call, format is
         ' checked to tell a known image type from an unknown one.
-        Dim cheminExtension As String = ChoixNomSauvegarde(1, format)
+        Dim cheminExtension As String = ChoixNomSauvegarde(IMAGE, format)
         If cheminExtension <> "" Then
             PicName = cheminExtension
             docPercent = InputBox("Saisissez le pourcentage à appliquer avant de sauvegarder l'image à l'écran : ", "Entrée du coefficient (en %) :", 100)
@@ -254,7 +254,7 @@ Partial Public Class Form1
         ' options at 8 to 23, the eight per-part blocks at 24 to 55, the title size at 56.
         Dim Sauver(0 To 9 * n_choix + 21) As String  ' dimensionne le tableau de CHAINES...
 
-        Dim nom As String = ChoixNomSauvegarde(2, format)
+        Dim nom As String = ChoixNomSauvegarde(TEXTE, format)
         If nom <> "" Then
             PlancheName = nom
             ' The part count goes first because every later position in the file is computed from

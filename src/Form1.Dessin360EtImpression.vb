@@ -231,9 +231,9 @@ Partial Public Class Form1
             ' 75 % gives k = 0.75, which also selects MyPen1 in DessinLignes360.
             Dim k As Single = coeff_reduc / 100                'pour usage ultérieur par les sub
             If Form2.CheckBox360.Checked = True Then
-                Dessin360(e.Graphics, k, True)
+                Dessin360(e.Graphics, k, IMPRIME)
             Else
-                Dessin180(e.Graphics, k, True)
+                Dessin180(e.Graphics, k, IMPRIME)
             End If
         Else
             MessageBox.Show("Désolé, 0% n'est pas une valeur admise, entrez 100% si vous ne voulez pas réduire l'image...")

@@ -50,9 +50,9 @@ Partial Public Class Form1
             ' The checkbox picks the full-circle or half-circle layout. Both are drawn at scale
             ' 1.0 on screen.
             If Form2.CheckBox360.Checked Then
-                Dessin360(e.Graphics, 1.0F, False)
+                Dessin360(e.Graphics, 1.0F, ECRAN)
             Else
-                Dessin180(e.Graphics, 1.0F, False)
+                Dessin180(e.Graphics, 1.0F, ECRAN)
             End If
 
         End If

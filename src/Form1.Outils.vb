@@ -8,16 +8,16 @@ Partial Public Class Form1
 #End Region
 
     Private Function ChoixNomSauvegarde(ByVal type As Integer, ByRef imgF As System.Drawing.Imaging.ImageFormat) As String
-        ' type = 1 (image) , 2 (texte)
+        ' type = IMAGE ou TEXTE
 
         Dim nom As String = ""
         Dim RetourSaveD As Windows.Forms.DialogResult
         Dim SaveD As SaveFileDialog = Nothing
 
-        ' Precondition: type must be 1 or 2. Any other value leaves SaveD as Nothing when the file
-        ' name is set below.
+        ' Precondition: type must be IMAGE or TEXTE. Any other value leaves SaveD as Nothing when the
+        ' file name is set below.
         Select Case type
-            Case 1 ' image
+            Case IMAGE
                 SaveD = SaveFileDialogImage
                 ' Copies the folder of the other dialog so image and text saves both open where
                 ' the user last went.
@@ -25,7 +25,7 @@ Partial Public Class Form1
                     SaveD.InitialDirectory = SaveFileDialogTexte.InitialDirectory
                 End If
 
-            Case 2 ' texte
+            Case TEXTE
                 SaveD = SaveFileDialogTexte
                 If SaveFileDialogImage.InitialDirectory <> "" Then
                     SaveD.InitialDirectory = SaveFileDialogImage.InitialDirectory
@@ -169,9 +169,9 @@ Partial Public Class Form1
         g.PageUnit = GraphicsUnit.Pixel
 
         If Form2.CheckBox360.Checked Then
-            Dessin360(g, k, False)
+            Dessin360(g, k, ECRAN)
         Else
-            Dessin180(g, k, False)
+            Dessin180(g, k, ECRAN)
         End If
         ' Only the drawing surfaces are disposed here. The returned bitmap belongs to the caller.
         mg.Dispose()
