@@ -198,8 +198,8 @@ Partial Public Class Form1
         Dim XX, YY As Integer
         ' When printing, the drawing is shifted by the page margins; on screen it starts at the
         ' origin.
-        XX = IIf(Impression, CInt(pd.DefaultPageSettings.Margins.Left), 0)
-        YY = IIf(Impression, CInt(pd.DefaultPageSettings.Margins.Top), 0)
+        XX = IIf(Impression, pd.DefaultPageSettings.Margins.Left, 0)
+        YY = IIf(Impression, pd.DefaultPageSettings.Margins.Top, 0)
         'Le Titre en premier !!
         If Form2.CheckBoxTitre.Checked Then
             ' The title uses zero rotation, so the rotation point passed is irrelevant.
@@ -245,8 +245,8 @@ Partial Public Class Form1
         a = CSng(180 / n_choix)
         Dim XX As Integer
         Dim YY As Integer
-        XX = IIf(Impression, CInt(pd.DefaultPageSettings.Margins.Left), 0)
-        YY = IIf(Impression, CInt(pd.DefaultPageSettings.Margins.Top), 0)
+        XX = IIf(Impression, pd.DefaultPageSettings.Margins.Left, 0)
+        YY = IIf(Impression, pd.DefaultPageSettings.Margins.Top, 0)
         For j = 1 To n_choix
             ' One path serves every sector; Reset clears the previous sector before the next is
             ' built.
@@ -290,8 +290,8 @@ Partial Public Class Form1
         Dim P As Integer
         Dim XX As Integer
         Dim YY As Integer
-        XX = IIf(Impression, CInt(pd.DefaultPageSettings.Margins.Left), 0)
-        YY = IIf(Impression, CInt(pd.DefaultPageSettings.Margins.Top), 0)
+        XX = IIf(Impression, pd.DefaultPageSettings.Margins.Left, 0)
+        YY = IIf(Impression, pd.DefaultPageSettings.Margins.Top, 0)
         ' The pen depends on the scale: MyPen1 below 0.8, MyPen2 otherwise.
         If k < 0.8 Then
             Pen1 = MyPen1
@@ -349,8 +349,8 @@ Partial Public Class Form1
         Dim brush As SolidBrush = Nothing
         Dim XX As Integer
         Dim YY As Integer
-        XX = IIf(Impression, CInt(pd.DefaultPageSettings.Margins.Left), 0)
-        YY = IIf(Impression, CInt(pd.DefaultPageSettings.Margins.Top), 0)
+        XX = IIf(Impression, pd.DefaultPageSettings.Margins.Left, 0)
+        YY = IIf(Impression, pd.DefaultPageSettings.Margins.Top, 0)
         For j = 1 To n_choix
             ' Here j is the geometric slot and P the part shown in it, the reverse of
             ' DessinParts180. With CheckBoxSens checked, both routines put part m in slot
@@ -391,11 +391,11 @@ Partial Public Class Form1
                             ' to 75. Any other Centrage value leaves position as the previous
                             ' string set it.
                             Case "MOY"
-                                position = CSng((rINF180 + rSUP180 - rc.Width) / 2)
+                                position = (rINF180 + rSUP180 - rc.Width) / 2
                             Case "MAX"
-                                position = CSng(rSUP180 - Portions(P).Marge - rc.Width)
+                                position = rSUP180 - Portions(P).Marge - rc.Width
                             Case "MIN"
-                                position = CSng(rINF180 + Portions(P).Marge)
+                                position = rINF180 + Portions(P).Marge
                         End Select
                         x0 = Centre_Dessin180.X + position * Math.Cos(beta)
                         y0 = Centre_Dessin180.Y - position * Math.Sin(beta)
@@ -405,11 +405,11 @@ Partial Public Class Form1
                             ' Reading inward, the string starts at its outer end, so the width is
                             ' added: the same example starts at 75 and ends at 45.
                             Case "MOY"
-                                position = CSng((rINF180 + rSUP180 + rc.Width) / 2)
+                                position = (rINF180 + rSUP180 + rc.Width) / 2
                             Case "MAX"
-                                position = CSng(rSUP180 - Portions(P).Marge)
+                                position = rSUP180 - Portions(P).Marge
                             Case "MIN"
-                                position = CSng(rINF180 + Portions(P).Marge + rc.Width)
+                                position = rINF180 + Portions(P).Marge + rc.Width
                         End Select
                         x0 = Centre_Dessin180.X + position * Math.Cos(beta)
                         y0 = Centre_Dessin180.Y - position * Math.Sin(beta)
@@ -425,11 +425,11 @@ Partial Public Class Form1
                             'le texte est tourné vers la gauche
                             Select Case Portions(P).Centrage
                                 Case "MOY"
-                                    position = CSng((rINF180 + rSUP180 - rc.Width) / 2)
+                                    position = (rINF180 + rSUP180 - rc.Width) / 2
                                 Case "MAX"
-                                    position = CSng(rSUP180 - Portions(P).Marge - rc.Width)
+                                    position = rSUP180 - Portions(P).Marge - rc.Width
                                 Case "MIN"
-                                    position = CSng(rINF180 + Portions(P).Marge)
+                                    position = rINF180 + Portions(P).Marge
                             End Select
                             x0 = Centre_Dessin180.X + position * Math.Cos(beta)
                             y0 = Centre_Dessin180.Y - position * Math.Sin(beta)
@@ -437,11 +437,11 @@ Partial Public Class Form1
                             'le texte est tourné vers la droite
                             Select Case Portions(P).Centrage
                                 Case "MOY"
-                                    position = CSng((rINF180 + rSUP180 + rc.Width) / 2)
+                                    position = (rINF180 + rSUP180 + rc.Width) / 2
                                 Case "MAX"
-                                    position = CSng(rSUP180 - Portions(P).Marge)
+                                    position = rSUP180 - Portions(P).Marge
                                 Case "MIN"
-                                    position = CSng(rINF180 + Portions(P).Marge + rc.Width)
+                                    position = rINF180 + Portions(P).Marge + rc.Width
                             End Select
                             x0 = Centre_Dessin180.X + position * Math.Cos(beta)
                             y0 = Centre_Dessin180.Y - position * Math.Sin(beta)
@@ -467,22 +467,22 @@ Partial Public Class Form1
                         If Form2.CheckBoxpart90.Checked Then
                             Select Case Portions(P).Centrage
                                 Case "MOY"
-                                    position = CSng((rINF180 + rSUP180 - rc.Width) / 2)
+                                    position = (rINF180 + rSUP180 - rc.Width) / 2
                                 Case "MAX"
-                                    position = CSng(rSUP180 - Portions(P).Marge - rc.Width)
+                                    position = rSUP180 - Portions(P).Marge - rc.Width
                                 Case "MIN"
-                                    position = CSng(rINF180 + Portions(P).Marge)
+                                    position = rINF180 + Portions(P).Marge
                             End Select
                             x0 = Centre_Dessin180.X + position * Math.Cos(gamma)
                             y0 = Centre_Dessin180.Y - position * Math.Sin(gamma)
                         Else
                             Select Case Portions(P).Centrage
                                 Case "MOY"
-                                    position = CSng((rINF180 + rSUP180 + rc.Width) / 2)
+                                    position = (rINF180 + rSUP180 + rc.Width) / 2
                                 Case "MAX"
-                                    position = CSng(rSUP180 - Portions(P).Marge)
+                                    position = rSUP180 - Portions(P).Marge
                                 Case "MIN"
-                                    position = CSng(rINF180 + Portions(P).Marge + rc.Width)
+                                    position = rINF180 + Portions(P).Marge + rc.Width
                             End Select
                             x0 = Centre_Dessin180.X + position * Math.Cos(gamma)
                             y0 = Centre_Dessin180.Y - position * Math.Sin(gamma)
@@ -493,23 +493,22 @@ Partial Public Class Form1
                             Case Is <= Math.PI / 2
                                 Select Case Portions(P).Centrage
                                     Case "MOY"
-                                        position = CSng((rINF180 + rSUP180 - rc.Width) / 2)
+                                        position = (rINF180 + rSUP180 - rc.Width) / 2
                                     Case "MAX"
-                                        position = CSng( _
-                                            rSUP180 - Portions(P).Marge - rc.Width)
+                                        position = rSUP180 - Portions(P).Marge - rc.Width
                                     Case "MIN"
-                                        position = CSng(rINF180 + Portions(P).Marge)
+                                        position = rINF180 + Portions(P).Marge
                                 End Select
                                 x0 = Centre_Dessin180.X + position * Math.Cos(gamma)
                                 y0 = Centre_Dessin180.Y - position * Math.Sin(gamma)
                             Case Else
                                 Select Case Portions(P).Centrage
                                     Case "MOY"
-                                        position = CSng((rINF180 + rSUP180 + rc.Width) / 2)
+                                        position = (rINF180 + rSUP180 + rc.Width) / 2
                                     Case "MAX"
-                                        position = CSng(rSUP180 - Portions(P).Marge)
+                                        position = rSUP180 - Portions(P).Marge
                                     Case "MIN"
-                                        position = CSng(rINF180 + Portions(P).Marge + rc.Width)
+                                        position = rINF180 + Portions(P).Marge + rc.Width
                                 End Select
                                 x0 = Centre_Dessin180.X + position * Math.Cos(gamma)
                                 y0 = Centre_Dessin180.Y - position * Math.Sin(gamma)
@@ -531,8 +530,8 @@ Partial Public Class Form1
         Dim j As Integer
         Dim XX As Integer
         Dim YY As Integer
-        XX = IIf(Impression, CInt(pd.DefaultPageSettings.Margins.Left), 0)
-        YY = IIf(Impression, CInt(pd.DefaultPageSettings.Margins.Top), 0)
+        XX = IIf(Impression, pd.DefaultPageSettings.Margins.Left, 0)
+        YY = IIf(Impression, pd.DefaultPageSettings.Margins.Top, 0)
         ' Leaves the interpolation mode set on the caller's Graphics.
         g.InterpolationMode = InterpolationMode.HighQualityBilinear
         Dim img As Image

@@ -541,7 +541,7 @@ Partial Public Class Form1
                 ActualiseImagePetite(n_part)
                 'Si l'angle saisi est égal à l'angle "tangentiel" de la part alors on définit automatiquement
                 'la propriété AXIAL à TRUE
-                Vignettes(n_part).Axial = CBool(IIf(Math.Abs(val1 - val0) < 0.001, True, False))
+                Vignettes(n_part).Axial = (Math.Abs(val1 - val0) < 0.001)
 
                 modif = True
                 PicName = "" 'pour redessiner le titre imprimé

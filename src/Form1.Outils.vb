@@ -233,26 +233,26 @@ Partial Public Class Form1
                 ' A line whose key does not match leaves the control as it was, and any value
                 ' other than the expected word counts as False.
                 If sPart(0) = "Bulles" Then
-                    Form2.CheckBoxTooltip.Checked = CBool(IIf(sPart(1) = "OUI", True, False))
+                    Form2.CheckBoxTooltip.Checked = (sPart(1) = "OUI")
                 End If
 
                 ' Part90
                 sPart = T(1).Split(":"c)
                 If sPart(0) = "Part90" Then
-                    Form2.CheckBoxpart90.Checked = CBool(IIf(sPart(1) = "HAUT", True, False))
+                    Form2.CheckBoxpart90.Checked = (sPart(1) = "HAUT")
                 End If
 
                 ' Impression PERSO
                 sPart = T(2).Split(":"c)
                 If sPart(0) = "Impression" Then
-                    Form2.CheckBoxPrintPerso.Checked = CBool(IIf(sPart(1) = "PERSO", True, False))
+                    Form2.CheckBoxPrintPerso.Checked = (sPart(1) = "PERSO")
                     ButtonPrint.Text = CStr(IIf(Form2.CheckBoxPrintPerso.Checked, "Impression PERSO", "Impression STANDARD"))
                 End If
 
                 ' Cadre
                 sPart = T(3).Split(":"c)
                 If sPart(0) = "Cadre" Then
-                    Form2.CheckBoxCadre.Checked = CBool(IIf(sPart(1) = "OUI", True, False))
+                    Form2.CheckBoxCadre.Checked = (sPart(1) = "OUI")
                 End If
 
                 ' Cadre espace horizontal
@@ -274,7 +274,7 @@ Partial Public Class Form1
                 ' Titre
                 sPart = T(6).Split(":"c)
                 If sPart(0) = "Titre" Then
-                    Form2.CheckBoxTitre.Checked = CBool(IIf(sPart(1) = "OUI", True, False))
+                    Form2.CheckBoxTitre.Checked = (sPart(1) = "OUI")
                 End If
 
                 ' Titre espace horizontal
@@ -294,37 +294,37 @@ Partial Public Class Form1
                 ' Cercle Inférieur
                 sPart = T(9).Split(":"c)
                 If sPart(0) = "Cercle Inf complet" Then
-                    Form2.CheckBoxCercleinf.Checked = CBool(IIf(sPart(1) = "OUI", True, False))
+                    Form2.CheckBoxCercleinf.Checked = (sPart(1) = "OUI")
                 End If
 
                 ' centre vignette
                 sPart = T(10).Split(":"c)
                 If sPart(0) = "Centre" Then
-                    Form2.CheckBoxCentre.Checked = CBool(IIf(sPart(1) = "OUI", True, False))
+                    Form2.CheckBoxCentre.Checked = (sPart(1) = "OUI")
                 End If
 
                 ' Sens Horaire
                 sPart = T(12).Split(":"c)
                 If sPart(0) = "Sens Horaire" Then
-                    Form2.CheckBoxSens.Checked = CBool(IIf(sPart(1) = "OUI", True, False))
+                    Form2.CheckBoxSens.Checked = (sPart(1) = "OUI")
                 End If
 
                 ' Disque Complet
                 sPart = T(13).Split(":"c)
                 If sPart(0) = "Disque Complet" Then
-                    Form2.CheckBox360.Checked = CBool(IIf(sPart(1) = "OUI", True, False))
+                    Form2.CheckBox360.Checked = (sPart(1) = "OUI")
                 End If
 
                 ' confirmer ou non les sauvegardes/chargements de planches
                 sPart = T(14).Split(":"c)
                 If sPart(0) = "Confirmation" Then
-                    Form2.CheckBoxConfirmation.Checked = CBool(IIf(sPart(1) = "OUI", True, False))
+                    Form2.CheckBoxConfirmation.Checked = (sPart(1) = "OUI")
                 End If
 
                 ' sauvegarder tout avec la planche
                 sPart = T(11).Split(":"c)
                 If sPart(0) = "SauvegardePrefs" Then
-                    Form2.CheckBoxSauvegardePrefs.Checked = CBool(IIf(sPart(1) = "OUI", True, False))
+                    Form2.CheckBoxSauvegardePrefs.Checked = (sPart(1) = "OUI")
                 End If
 
             End If
@@ -381,7 +381,7 @@ Partial Public Class Form1
         ' transforme une couleur normale en code retour
 
         Dim i As Integer
-        Dim n As Integer = Nothing
+        Dim n As Integer
         Dim ok As Boolean = False
         Dim tmp As CouleurPerso
 
