@@ -198,10 +198,8 @@ Partial Public Class Form1
     Private Sub ButtonSaveImage_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonSaveImage.Click
         Dim MyCoeff As Single
         Dim docPercent As String
-        Dim EXTENSION As String
         Dim format As System.Drawing.Imaging.ImageFormat = Nothing
         Dim Mondessin As Bitmap
-        Dim monGraph As Graphics = Nothing
         ' An empty result means no file was chosen and nothing is done. After the call, format is
         ' checked to tell a known image type from an unknown one.
         Dim cheminExtension As String = ChoixNomSauvegarde(IMAGE, format)
@@ -216,12 +214,7 @@ Partial Public Class Form1
                     MyCoeff = MyCoeff / 100
 
                     If format IsNot Nothing Then
-                        EXTENSION = "I"
-                        If EXTENSION.ToUpper = "I" Then
-                            Mondessin = DessinSaveImage(MyCoeff, True)
-                        Else
-                            Mondessin = DessinSaveImage(MyCoeff, False)
-                        End If
+                        Mondessin = DessinSaveImage(MyCoeff, True)
 
                         Mondessin.Save(PicName, format)
                         Mondessin.Dispose()

@@ -99,13 +99,11 @@ Partial Public Class Form1
         'Les coordonnées sont en mm
         Dim positn As PointF
         Dim location As PointF
-        Dim myRect As RectangleF
         Dim myPath As GraphicsPath
         Dim myMatrix As Matrix
         Dim myStringFormat As StringFormat
         positn = New PointF(x1, y1)
         location = New PointF(a, b)
-        myRect = New RectangleF(a, b, 2, 2)
         myStringFormat = New StringFormat(0)
         myPath = New GraphicsPath()
         myMatrix = New Matrix()

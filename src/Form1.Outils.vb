@@ -141,7 +141,6 @@ Partial Public Class Form1
         ' The bitmap takes the size of the screen work area times k. Example: a 1920x1040 work
         ' area with k=2 gives 3840x2080.
         Dim TailleImageFinale As Size = New Size(WA.Right - WA.Left, WA.Bottom - WA.Top)
-        Dim Brush As New SolidBrush(Color.White)
 
         ' Any printer name other than this exact text is treated as an available printer.
         If ImpGfx And pd.PrinterSettings.PrinterName <> "L'imprimante par défaut n'est pas définie." Then
@@ -176,7 +175,6 @@ Partial Public Class Form1
         ' Only the drawing surfaces are disposed here. The returned bitmap belongs to the caller.
         mg.Dispose()
         g.Dispose()
-        Brush.Dispose()
 
         Return imageFinale
     End Function
@@ -408,7 +406,6 @@ Partial Public Class Form1
         ' retourne 'true' si c est une couleur standard du tableau
 
         Dim i As Integer
-        Dim n As Integer
         Dim ok As Boolean = False
         Dim tmp As CouleurPerso
 
@@ -416,7 +413,6 @@ Partial Public Class Form1
         While i <= 47
             tmp = Tableau_Couleurs(i)
             If (tmp.B = c.B) And (tmp.R = c.R) And (tmp.G = c.G) Then
-                n = tmp.Num
                 i = 48
                 ok = True
             End If
