@@ -342,7 +342,7 @@ Partial Public Class Form1
 
             Dim resultat As String
             Dim chaine As String
-            Dim tabtab() As String
+            Dim morceaux() As String
             chaine = "Choisissez le pourcentage :" & vbCrLf &
             "(nombre décimal de 0 à 100%)"
 
@@ -350,8 +350,8 @@ Partial Public Class Form1
             If resultat <> "" Then
                 ' A single dot is turned into a comma, so "12.5" becomes "12,5" before CSng, which
                 ' follows the current culture. Input with several dots is passed on unchanged.
-                tabtab = Split(resultat, ".", , CompareMethod.Binary)
-                If tabtab.Length = 2 Then resultat = tabtab(0) & "," & tabtab(1)
+                morceaux = Split(resultat, ".", , CompareMethod.Binary)
+                If morceaux.Length = 2 Then resultat = morceaux(0) & "," & morceaux(1)
 
                 Dim val1 As Single
                 Try : val1 = CSng(resultat) : Catch ex As InvalidCastException : Exit Sub : End Try
@@ -515,7 +515,7 @@ Partial Public Class Form1
         Dim n_part As Integer = PartCliquéeDroit
         'calcul de la valeur de l'angle à afficher:
         Dim val0 As Single = CSng(Math.Round(90.0R - 180.0F * CalculeBissectrice(PartCliquéeDroit) / Math.PI, 1))
-        Dim tabtab() As String
+        Dim morceaux() As String
 
         chaine = "Saisissez l'angle (en degrés) à appliquer à l'image insérée : " & vbCrLf &
                 "Cet angle est mesuré par rapport à l'horizontale vers la droite de l'écran (axe Ox)" & vbCrLf &
@@ -528,8 +528,8 @@ Partial Public Class Form1
             resultat = InputBox(chaine, "Entrée de l'angle (décimal, en °) :", CStr(Vignettes(n_part).AngleRot))
 
             If resultat <> "" Then
-                tabtab = Split(resultat, ".", , CompareMethod.Binary)
-                If tabtab.Length = 2 Then resultat = tabtab(0) & "," & tabtab(1)
+                morceaux = Split(resultat, ".", , CompareMethod.Binary)
+                If morceaux.Length = 2 Then resultat = morceaux(0) & "," & morceaux(1)
 
                 Dim val1 As Single
                 ' val1 stays a Single of its own so it can be compared with val0 within 0.001 to
@@ -563,7 +563,7 @@ Partial Public Class Form1
         Dim resultat As String
         Dim chaine As String
         Dim n_part As Integer = PartCliquéeDroit
-        Dim tabtab() As String
+        Dim morceaux() As String
 
         chaine = "Saisissez le pourcentage à appliquer à l'image insérée : "
 
@@ -573,8 +573,8 @@ Partial Public Class Form1
             resultat = InputBox(chaine, "Entrée du coefficient (décimal, de 0 à 100%) :", CStr(Vignettes(n_part).Coeff * 100.0F))
 
             If resultat <> "" Then
-                tabtab = Split(resultat, ".", , CompareMethod.Binary)
-                If tabtab.Length = 2 Then resultat = tabtab(0) & "," & tabtab(1)
+                morceaux = Split(resultat, ".", , CompareMethod.Binary)
+                If morceaux.Length = 2 Then resultat = morceaux(0) & "," & morceaux(1)
 
                 Dim val1 As Single
                 Try : val1 = CSng(resultat) : Catch ex As InvalidCastException : End Try
