@@ -66,11 +66,11 @@ Partial Public Class Form1
         ''' <summary>
         ''' Parameters map in B, R, G order, not R, G, B.
         ''' </summary>
-        Public Sub New(ByVal x As Integer, ByVal y As Integer, ByVal z As Integer, ByVal t As Integer)
-            Me.B = x
-            Me.R = y
-            Me.G = z
-            Me.Num = t
+        Public Sub New(ByVal b As Integer, ByVal r As Integer, ByVal g As Integer, ByVal num As Integer)
+            Me.B = b
+            Me.R = r
+            Me.G = g
+            Me.Num = num
         End Sub
     End Structure
 
