@@ -13,12 +13,12 @@ Partial Public Class Form1
         ' When printing, the page margins are added after scaling by k, so the board shifts by the
         ' same margin whatever the percentage. Margins are in hundredths of an inch, the unit of
         ' the default printer Graphics. On screen both offsets are 0.
-        Dim d As Integer = IIf(Impression = True, pd.DefaultPageSettings.Margins.Left, 0) 'marges gauche pour A4 imprimé
-        Dim e As Integer = IIf(Impression = True, pd.DefaultPageSettings.Margins.Top, 0) 'marges haut pour A4 imprimé
+        Dim XX As Integer = IIf(Impression = True, pd.DefaultPageSettings.Margins.Left, 0) 'marges gauche pour A4 imprimé
+        Dim YY As Integer = IIf(Impression = True, pd.DefaultPageSettings.Margins.Top, 0) 'marges haut pour A4 imprimé
         '------------------------ décodage du titre et sa couleur----------------------
         If Form2.CheckBoxTitre.Checked = True Then                 'pointillés sur l'écran et pas sur la planche imprimée
             Dim MyBrush As New SolidBrush(Couleur_Titre)
-            DrawRotatedString(g, Titre_Imprime, k * Taille_Titre, MyBrush, d + k * TitreX, e + k * TitreY, d + k * 20, e + k * 20, 0)
+            DrawRotatedString(g, Titre_Imprime, k * Taille_Titre, MyBrush, XX + k * TitreX, YY + k * TitreY, XX + k * 20, YY + k * 20, 0)
             MyBrush.Dispose()
         End If
         '---------------Choix de taille pour le cercle intérieur éventuel---------------------
@@ -38,8 +38,8 @@ Partial Public Class Form1
         ' must describe the same sector.
         Dim angle As Single = 360 / n_choix
         Dim i, j As Integer
-        Dim d As Integer = IIf(Impression = True, pd.DefaultPageSettings.Margins.Left, 0) 'marges gauche pour A4 imprimé
-        Dim e As Integer = IIf(Impression = True, pd.DefaultPageSettings.Margins.Top, 0) 'marges haut pour A4 imprimé
+        Dim XX As Integer = IIf(Impression = True, pd.DefaultPageSettings.Margins.Left, 0) 'marges gauche pour A4 imprimé
+        Dim YY As Integer = IIf(Impression = True, pd.DefaultPageSettings.Margins.Top, 0) 'marges haut pour A4 imprimé
 
         For i = 1 To n_choix Step 1        '0 doit être calculé en (1) et 180 aussi mais pas en (2)
             myPath.Reset()
@@ -48,14 +48,14 @@ Partial Public Class Form1
             ' DessinTextes360 reaches the same mapping the other way round, so colours and texts
             ' stay together.
             j = IIf(Form2.CheckBoxSens.Checked = True, n_choix + 1 - i, i)                '(1) permet de construire autant de triangles
-            myPath.AddLine(CSng(d + k * (Centre_Dessin360.X + rINF360 * Math.Cos((j - 1) * angle360))), CSng(e + k * (Centre_Dessin360.Y - rINF360 * Math.Sin((j - 1) * angle360))), CSng(d + k * (Centre_Dessin360.X + rSUP360 * Math.Cos((j - 1) * angle360))), CSng(e + k * (Centre_Dessin360.Y - rSUP360 * Math.Sin((j - 1) * angle360))))
+            myPath.AddLine(CSng(XX + k * (Centre_Dessin360.X + rINF360 * Math.Cos((j - 1) * angle360))), CSng(YY + k * (Centre_Dessin360.Y - rINF360 * Math.Sin((j - 1) * angle360))), CSng(XX + k * (Centre_Dessin360.X + rSUP360 * Math.Cos((j - 1) * angle360))), CSng(YY + k * (Centre_Dessin360.Y - rSUP360 * Math.Sin((j - 1) * angle360))))
             ' GDI+ measures arc angles clockwise with y pointing down, so the start and sweep are
             ' negated to match the counter-clockwise angles used with y - r·sin. The path goes
             ' from the inner edge to the outer edge, along the outer arc, back to the inner
             ' radius, then along the inner arc to its start.
-            myPath.AddArc(d + k * (Centre_Dessin360.X - rSUP360), e + k * (Centre_Dessin360.Y - rSUP360), k * 2 * rSUP360, k * 2 * rSUP360, -(j - 1) * angle, -angle)
-            myPath.AddLine(CSng(d + k * (Centre_Dessin360.X + rSUP360 * Math.Cos(j * angle360))), CSng(e + k * (Centre_Dessin360.Y - rSUP360 * Math.Sin(j * angle360))), CSng(d + k * (Centre_Dessin360.X + rINF360 * Math.Cos(j * angle360))), CSng(e + k * (Centre_Dessin360.Y - rINF360 * Math.Sin(j * angle360))))
-            myPath.AddArc(d + k * (Centre_Dessin360.X - rINF360), e + k * (Centre_Dessin360.Y - rINF360), k * 2 * rINF360, k * 2 * rINF360, -j * angle, angle)
+            myPath.AddArc(XX + k * (Centre_Dessin360.X - rSUP360), YY + k * (Centre_Dessin360.Y - rSUP360), k * 2 * rSUP360, k * 2 * rSUP360, -(j - 1) * angle, -angle)
+            myPath.AddLine(CSng(XX + k * (Centre_Dessin360.X + rSUP360 * Math.Cos(j * angle360))), CSng(YY + k * (Centre_Dessin360.Y - rSUP360 * Math.Sin(j * angle360))), CSng(XX + k * (Centre_Dessin360.X + rINF360 * Math.Cos(j * angle360))), CSng(YY + k * (Centre_Dessin360.Y - rINF360 * Math.Sin(j * angle360))))
+            myPath.AddArc(XX + k * (Centre_Dessin360.X - rINF360), YY + k * (Centre_Dessin360.Y - rINF360), k * 2 * rINF360, k * 2 * rINF360, -j * angle, angle)
             myPath.CloseFigure()
             Dim myBrush As New SolidBrush(Portions(i).Fond)
             g.FillPath(myBrush, myPath)
@@ -65,24 +65,24 @@ Partial Public Class Form1
     End Sub
 
     Private Sub DessinLignes360(ByVal g As Graphics, ByVal k As Single, ByVal Impression As Boolean)
-        Dim d As Integer = IIf(Impression = True, pd.DefaultPageSettings.Margins.Left, 0) 'marges gauche pour A4 imprimé
-        Dim e As Integer = IIf(Impression = True, pd.DefaultPageSettings.Margins.Top, 0) 'marges haut pour A4 imprimé
+        Dim XX As Integer = IIf(Impression = True, pd.DefaultPageSettings.Margins.Left, 0) 'marges gauche pour A4 imprimé
+        Dim YY As Integer = IIf(Impression = True, pd.DefaultPageSettings.Margins.Top, 0) 'marges haut pour A4 imprimé
         ' MyPen1 is used below 80 % scale, MyPen2 from 80 % up.
         Dim myPen As Pen = IIf(k < 0.8, MyPen1, MyPen2)
-        g.DrawEllipse(myPen, d + k * (Centre_Dessin360.X - rSUP360), e + k * (Centre_Dessin360.Y - rSUP360), k * 2 * rSUP360, k * 2 * rSUP360)
-        If rINF360 <> 0 Then g.DrawEllipse(myPen, d + k * (Centre_Dessin360.X - rINF360), e + k * (Centre_Dessin360.Y - rINF360), k * 2 * rINF360, k * 2 * rINF360)
+        g.DrawEllipse(myPen, XX + k * (Centre_Dessin360.X - rSUP360), YY + k * (Centre_Dessin360.Y - rSUP360), k * 2 * rSUP360, k * 2 * rSUP360)
+        If rINF360 <> 0 Then g.DrawEllipse(myPen, XX + k * (Centre_Dessin360.X - rINF360), YY + k * (Centre_Dessin360.Y - rINF360), k * 2 * rINF360, k * 2 * rINF360)
         ' The centre mark is a 1 by 1 ellipse and is not scaled by k.
-        If Form2.CheckBoxCentre.Checked = True Then g.DrawEllipse(myPen, d + k * Centre_Dessin360.X, e + k * Centre_Dessin360.Y, 1, 1)
+        If Form2.CheckBoxCentre.Checked = True Then g.DrawEllipse(myPen, XX + k * Centre_Dessin360.X, YY + k * Centre_Dessin360.Y, 1, 1)
         Dim i As Integer
         ' i runs to n_choix, so the last line, at 2π, falls on the line at angle 0, and all
         ' n_choix borders are drawn.
         For i = 1 To n_choix Step 1
-            g.DrawLine(myPen, CSng(d + k * (Centre_Dessin360.X + rSUP360 * Math.Cos(i * angle360))), CSng(e + k * (Centre_Dessin360.Y - rSUP360 * Math.Sin(i * angle360))), CSng(d + k * (Centre_Dessin360.X + rINF360 * Math.Cos(i * angle360))), CSng(e + k * (Centre_Dessin360.Y - rINF360 * Math.Sin(i * angle360))))
+            g.DrawLine(myPen, CSng(XX + k * (Centre_Dessin360.X + rSUP360 * Math.Cos(i * angle360))), CSng(YY + k * (Centre_Dessin360.Y - rSUP360 * Math.Sin(i * angle360))), CSng(XX + k * (Centre_Dessin360.X + rINF360 * Math.Cos(i * angle360))), CSng(YY + k * (Centre_Dessin360.Y - rINF360 * Math.Sin(i * angle360))))
         Next  'cette boucle trace les droites
         If Form2.CheckBoxCadre.Checked = True Then
             ' The width reduces to 2·rSUP360 + 2·CadreX, centred on the disc. The frame runs from
             ' TitreY - CadreY down to Ligne_Horiz + CadreY.
-            g.DrawRectangle(myPen, d + k * (Centre_Dessin360.X - rSUP360 - CadreX), e + k * (TitreY - CadreY), k * (2 * Centre_Dessin360.X - 2 * (Centre_Dessin360.X - rSUP360) + 2 * CadreX), k * (Ligne_Horiz + 2 * CadreY - TitreY))
+            g.DrawRectangle(myPen, XX + k * (Centre_Dessin360.X - rSUP360 - CadreX), YY + k * (TitreY - CadreY), k * (2 * Centre_Dessin360.X - 2 * (Centre_Dessin360.X - rSUP360) + 2 * CadreX), k * (Ligne_Horiz + 2 * CadreY - TitreY))
         End If
     End Sub
 
@@ -98,8 +98,8 @@ Partial Public Class Form1
         Dim i, j As Integer
         Dim R_Lettre As Single    'calcul du rayon de centrage de chaque texte
         Dim MyBrush As SolidBrush
-        Dim d As Integer = IIf(Impression = True, pd.DefaultPageSettings.Margins.Left, 0) 'marges gauche pour A4 imprimé
-        Dim e As Integer = IIf(Impression = True, pd.DefaultPageSettings.Margins.Top, 0) 'marges haut pour A4 imprimé
+        Dim XX As Integer = IIf(Impression = True, pd.DefaultPageSettings.Margins.Left, 0) 'marges gauche pour A4 imprimé
+        Dim YY As Integer = IIf(Impression = True, pd.DefaultPageSettings.Margins.Top, 0) 'marges haut pour A4 imprimé
 
         '-------------------------------------------------------------------------------------------------------------------------
         's'il y a deux parts rajouter un Pi/2 à l'angle_lettre pour faire centrer la lecture verticale du texte
@@ -158,7 +158,7 @@ Partial Public Class Form1
                 x = x2 - 0.2035 * Taille_Lettres                                    'position de début de la lecture d'une ligne de texte NORMALE
                 y = y2 - Taille_Lettres * 0.2 - rectangle.Height / 2
                 MyBrush = New SolidBrush(Portions(j).Couleur)
-                DrawRotatedString(g, Portions(j).Choix1, k * Taille_Lettres, MyBrush, d + k * x, e + k * y, d + k * x2, e + k * y2, -angle2)     'dessine la ligne de texte normal
+                DrawRotatedString(g, Portions(j).Choix1, k * Taille_Lettres, MyBrush, XX + k * x, YY + k * y, XX + k * x2, YY + k * y2, -angle2)     'dessine la ligne de texte normal
                 MyBrush.Dispose()
                 ' The second line reuses the radius rules with Choix2's own width and is placed at
                 ' angle1.
@@ -192,7 +192,7 @@ Partial Public Class Form1
                     x = x2 - 0.2035 * Taille_Lettres
                     y = y2 - Taille_Lettres * 0.2 - rectangle.Height / 2
                     MyBrush = New SolidBrush(Portions(j).Couleur)
-                    DrawRotatedString(g, Portions(j).Choix2, k * Taille_Lettres, MyBrush, d + k * x, e + k * y, d + k * x2, e + k * y2, -angle1)        'dessine l'éventuelle ligne de texte inversé
+                    DrawRotatedString(g, Portions(j).Choix2, k * Taille_Lettres, MyBrush, XX + k * x, YY + k * y, XX + k * x2, YY + k * y2, -angle1)        'dessine l'éventuelle ligne de texte inversé
                     MyBrush.Dispose()
                 End If
             End If
@@ -257,34 +257,34 @@ Partial Public Class Form1
     End Sub
 
     Private Sub DessinPrintParts180(ByVal g As Graphics)
-        Dim centreinterieur, centrepetiteinterieur As Point
+        Dim coinSuperieur, coinInferieur As Point
         Dim myPath As New GraphicsPath
         Dim angle As Single
-        Dim i, j, teta, teta2, x, y As Integer
+        Dim i, j, centreX, centreY, x, y As Integer
         angle = 180 / n_choix
-        ' The half board has radius 530, with its diameter on y = 680 from x = 50 to 1110. (teta,
-        ' teta2) = (580, 680) is the centre. The two Point values are the top-left corners of the
-        ' outer and inner arc boxes.
+        ' The half board has radius 530, with its diameter on y = 680 from x = 50 to 1110.
+        ' (centreX, centreY) = (580, 680) is the centre. The two Point values are the top-left
+        ' corners of the outer and inner arc boxes.
         Dim rPetitesuperieur As Single = 530
         Dim rPetiteinferieur As Single
         If BoxRINF.Text <> "" Then rPetiteinferieur = CSng(BoxRINF.Text) * rPetitesuperieur / 100 Else rPetiteinferieur = 0
         x = 50
         y = 680
-        teta = x + rPetitesuperieur
-        teta2 = y
-        centreinterieur.X = x
-        centreinterieur.Y = y - rPetitesuperieur
-        centrepetiteinterieur.X = teta - rPetiteinferieur
-        centrepetiteinterieur.Y = y - rPetiteinferieur
+        centreX = x + rPetitesuperieur
+        centreY = y
+        coinSuperieur.X = x
+        coinSuperieur.Y = y - rPetitesuperieur
+        coinInferieur.X = centreX - rPetiteinferieur
+        coinInferieur.Y = y - rPetiteinferieur
         For i = 1 To n_choix Step 1        '0 doit être calculé en (1) et 180 aussi mais pas en (2)
             myPath.Reset()
             j = IIf(Form2.CheckBoxSens.Checked = True, n_choix + 1 - i, i)                '(1) permet de construire autant de triangles
             ' In 360 mode no sector is filled here.
             If Form2.CheckBox360.Checked = False Then
-                myPath.AddLine(CSng(teta + rPetiteinferieur * Math.Cos((j - 1) * angle180)), CSng(teta2 - rPetiteinferieur * Math.Sin((j - 1) * angle180)), CSng(teta + rPetitesuperieur * Math.Cos((j - 1) * angle180)), CSng(teta2 - rPetitesuperieur * Math.Sin((j - 1) * angle180)))
-                myPath.AddArc(centreinterieur.X, centreinterieur.Y, 2 * rPetitesuperieur, 2 * rPetitesuperieur, -(j - 1) * angle, -angle)
-                myPath.AddLine(CSng(teta + rPetitesuperieur * Math.Cos(j * angle180)), CSng(teta2 - rPetitesuperieur * Math.Sin(j * angle180)), CSng(teta + rPetiteinferieur * Math.Cos(j * angle180)), CSng(teta2 - rPetiteinferieur * Math.Sin(j * angle180)))
-                myPath.AddArc(centrepetiteinterieur.X, centrepetiteinterieur.Y, 2 * rPetiteinferieur, 2 * rPetiteinferieur, -j * angle, angle)
+                myPath.AddLine(CSng(centreX + rPetiteinferieur * Math.Cos((j - 1) * angle180)), CSng(centreY - rPetiteinferieur * Math.Sin((j - 1) * angle180)), CSng(centreX + rPetitesuperieur * Math.Cos((j - 1) * angle180)), CSng(centreY - rPetitesuperieur * Math.Sin((j - 1) * angle180)))
+                myPath.AddArc(coinSuperieur.X, coinSuperieur.Y, 2 * rPetitesuperieur, 2 * rPetitesuperieur, -(j - 1) * angle, -angle)
+                myPath.AddLine(CSng(centreX + rPetitesuperieur * Math.Cos(j * angle180)), CSng(centreY - rPetitesuperieur * Math.Sin(j * angle180)), CSng(centreX + rPetiteinferieur * Math.Cos(j * angle180)), CSng(centreY - rPetiteinferieur * Math.Sin(j * angle180)))
+                myPath.AddArc(coinInferieur.X, coinInferieur.Y, 2 * rPetiteinferieur, 2 * rPetiteinferieur, -j * angle, angle)
                 myPath.CloseFigure()
                 Dim myBrush As New SolidBrush(Portions(i).Fond)
                 g.FillPath(myBrush, myPath)
@@ -297,34 +297,34 @@ Partial Public Class Form1
     End Sub
 
     Private Sub DessinPrintLignes180(ByVal g As Graphics)
-        Dim centreinterieur, centrepetiteinterieur As Point
-        Dim i, x, y, teta, teta2 As Integer
+        Dim coinSuperieur, coinInferieur As Point
+        Dim i, x, y, centreX, centreY As Integer
         Dim myPen As Pen = MyPen2
         Dim rPetitesuperieur As Single = 530
         Dim rPetiteinferieur As Single
         If BoxRINF.Text <> "" Then rPetiteinferieur = CSng(BoxRINF.Text) * rPetitesuperieur / 100 Else rPetiteinferieur = 0
         x = 50
         y = 680
-        teta = x + rPetitesuperieur
-        teta2 = y
-        centreinterieur.X = x
-        centreinterieur.Y = y - rPetitesuperieur
-        centrepetiteinterieur.X = teta - rPetiteinferieur
-        centrepetiteinterieur.Y = y - rPetiteinferieur
+        centreX = x + rPetitesuperieur
+        centreY = y
+        coinSuperieur.X = x
+        coinSuperieur.Y = y - rPetitesuperieur
+        coinInferieur.X = centreX - rPetiteinferieur
+        coinInferieur.Y = y - rPetiteinferieur
         ' Only the upper half is drawn; in GDI+, 0 to -180 degrees goes upward.
-        g.DrawArc(myPen, centreinterieur.X, centreinterieur.Y, 2 * rPetitesuperieur, 2 * rPetitesuperieur, 0, -180)
-        If rPetiteinferieur <> 0 Then g.DrawArc(myPen, centrepetiteinterieur.X, centrepetiteinterieur.Y, 2 * rPetiteinferieur, 2 * rPetiteinferieur, 0, -180)
+        g.DrawArc(myPen, coinSuperieur.X, coinSuperieur.Y, 2 * rPetitesuperieur, 2 * rPetitesuperieur, 0, -180)
+        If rPetiteinferieur <> 0 Then g.DrawArc(myPen, coinInferieur.X, coinInferieur.Y, 2 * rPetiteinferieur, 2 * rPetiteinferieur, 0, -180)
         ' Adds the lower half of the inner circle, completing it below the diameter.
-        If Form2.CheckBoxCercleinf.Checked = True Then g.DrawArc(myPen, centrepetiteinterieur.X, centrepetiteinterieur.Y, 2 * rPetiteinferieur, 2 * rPetiteinferieur, 0, 180)
-        If Form2.CheckBoxCentre.Checked = True Then g.DrawEllipse(myPen, teta, teta2, 1, 1)
+        If Form2.CheckBoxCercleinf.Checked = True Then g.DrawArc(myPen, coinInferieur.X, coinInferieur.Y, 2 * rPetiteinferieur, 2 * rPetiteinferieur, 0, 180)
+        If Form2.CheckBoxCentre.Checked = True Then g.DrawEllipse(myPen, centreX, centreY, 1, 1)
         ' The diameter is drawn as two segments from the outer edge to the inner edge, leaving the
         ' inner circle open.
-        g.DrawLine(myPen, centreinterieur.X, y, centrepetiteinterieur.X, y)
-        g.DrawLine(myPen, centreinterieur.X + 2 * rPetitesuperieur, y, centrepetiteinterieur.X + 2 * rPetiteinferieur, y)
+        g.DrawLine(myPen, coinSuperieur.X, y, coinInferieur.X, y)
+        g.DrawLine(myPen, coinSuperieur.X + 2 * rPetitesuperieur, y, coinInferieur.X + 2 * rPetiteinferieur, y)
         ' Borders at 0 and 180 degrees lie on the diameter, so only the n_choix - 1 inner borders
         ' are drawn.
         For i = 1 To n_choix - 1 Step 1
-            g.DrawLine(myPen, CSng(teta + rPetitesuperieur * Math.Cos(i * angle180)), CSng(teta2 - rPetitesuperieur * Math.Sin(i * angle180)), CSng(teta + rPetiteinferieur * Math.Cos(i * angle180)), CSng(teta2 - rPetiteinferieur * Math.Sin(i * angle180)))
+            g.DrawLine(myPen, CSng(centreX + rPetitesuperieur * Math.Cos(i * angle180)), CSng(centreY - rPetitesuperieur * Math.Sin(i * angle180)), CSng(centreX + rPetiteinferieur * Math.Cos(i * angle180)), CSng(centreY - rPetiteinferieur * Math.Sin(i * angle180)))
         Next  'cette boucle trace les droites
         ' The bottom edge is at 680 + CadreY. The width covers the diameter plus CadreX on each
         ' side.
@@ -332,11 +332,11 @@ Partial Public Class Form1
     End Sub
 
     Private Sub DessinPrintTextes180(ByVal g As Graphics)
-        Dim centreinterieur, centrepetiteinterieur As Point
+        Dim coinSuperieur, coinInferieur As Point
         Dim angle As Double
         Dim rectangle As RectangleF
         Dim x, y As Double
-        Dim i, j, teta, teta2 As Integer
+        Dim i, j, centreX, centreY As Integer
         Dim R_Lettre As Single    'calcul du rayon de centrage de chaque texte
         Dim rPetitesuperieur, rPetiteinferieur As Single
         Dim MyBrush As SolidBrush
@@ -344,12 +344,12 @@ Partial Public Class Form1
         If BoxRINF.Text <> "" Then rPetiteinferieur = CSng(BoxRINF.Text) * rPetitesuperieur / 100 Else rPetiteinferieur = 0
         x = 50
         y = 680
-        teta = x + rPetitesuperieur
-        teta2 = y
-        centreinterieur.X = x
-        centreinterieur.Y = y - rPetitesuperieur
-        centrepetiteinterieur.X = teta - rPetiteinferieur
-        centrepetiteinterieur.Y = y - rPetiteinferieur
+        centreX = x + rPetitesuperieur
+        centreY = y
+        coinSuperieur.X = x
+        coinSuperieur.Y = y - rPetitesuperieur
+        coinInferieur.X = centreX - rPetiteinferieur
+        coinInferieur.Y = y - rPetiteinferieur
         For i = 1 To n_choix Step 1
             j = IIf(Form2.CheckBoxSens.Checked = True, n_choix + 1 - i, i)
             If Portions(j).Choix1 <> "" Then           'le dessin de textes se produit seulement si on a un texte
@@ -361,12 +361,12 @@ Partial Public Class Form1
                 If n_choix Mod 2 = 1 And ((n_choix - 1) / 2) * angle180 < angle And angle < ((n_choix + 1) / 2) * angle180 Then 'si le nombre de choix est impair et angle central
                     If Form2.CheckBoxpart90.Checked = True Then
                         R_Lettre = (rPetiteinferieur + rPetitesuperieur - rectangle.Width) / 2
-                        x = teta + R_Lettre * Math.Cos(angle)
-                        y = teta2 - R_Lettre * Math.Sin(angle)
+                        x = centreX + R_Lettre * Math.Cos(angle)
+                        y = centreY - R_Lettre * Math.Sin(angle)
                     Else
                         R_Lettre = (rPetiteinferieur + rPetitesuperieur + rectangle.Width) / 2
-                        x = teta + R_Lettre * Math.Cos(angle)
-                        y = teta2 - R_Lettre * Math.Sin(angle)
+                        x = centreX + R_Lettre * Math.Cos(angle)
+                        y = centreY - R_Lettre * Math.Sin(angle)
                         angle -= Math.PI
                     End If 'inscripton avec un rayon centré
                 Else                                                                                                   'si le nombre de choix est pair ou angle excentré
@@ -377,12 +377,12 @@ Partial Public Class Form1
                     Select Case angle
                         Case Is <= Math.PI / 2
                             R_Lettre = (rPetiteinferieur + rPetitesuperieur - rectangle.Width) / 2
-                            x = teta + R_Lettre * Math.Cos(angle)
-                            y = teta2 - R_Lettre * Math.Sin(angle)
+                            x = centreX + R_Lettre * Math.Cos(angle)
+                            y = centreY - R_Lettre * Math.Sin(angle)
                         Case Else
                             R_Lettre = (rPetiteinferieur + rPetitesuperieur + rectangle.Width) / 2
-                            x = teta + R_Lettre * Math.Cos(angle)
-                            y = teta2 - R_Lettre * Math.Sin(angle)
+                            x = centreX + R_Lettre * Math.Cos(angle)
+                            y = centreY - R_Lettre * Math.Sin(angle)
                             angle -= Math.PI
                     End Select                                                                                                      'rayon excentré
                 End If
@@ -397,12 +397,12 @@ Partial Public Class Form1
     End Sub
     '-------------------------------------------------------------------
     Private Sub DessinPrintVignettes(ByVal g As Graphics)
-        Dim Rx, Ry, x, y, teta, teta2 As Integer
+        Dim Rx, Ry, x, y, centreX, centreY As Integer
         Dim t As Integer
         x = 50
         y = 680
-        teta = x + 530
-        teta2 = y
+        centreX = x + 530
+        centreY = y
         g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBilinear 'voir pour 60 ou 65 vignettes...
         For t = 1 To Max_Choix
             If Not Vignettes(t).ImagePetite Is Nothing And Vignettes(t).Visible Then ' Si l'image existe et visible 
@@ -410,7 +410,7 @@ Partial Public Class Form1
                 ' reapplied around the print centre (580, 680). Images keep their own pixel size.
                 Rx = Vignettes(t).Pos.X - Centre_Dessin180.X 'rapporte les positions des vignettes par rapport à ce point
                 Ry = Vignettes(t).Pos.Y - Centre_Dessin180.Y
-                g.DrawImage(Vignettes(t).ImagePetite, teta + Rx, teta2 + Ry, Vignettes(t).ImagePetite.Width, Vignettes(t).ImagePetite.Height)
+                g.DrawImage(Vignettes(t).ImagePetite, centreX + Rx, centreY + Ry, Vignettes(t).ImagePetite.Width, Vignettes(t).ImagePetite.Height)
             End If
         Next
     End Sub
@@ -432,22 +432,22 @@ Partial Public Class Form1
     Private Sub DessinPrintParts360(ByVal g As Graphics)
         Dim myPath As New GraphicsPath
         Dim angle As Single = 360 / n_choix
-        Dim i, j, teta, teta2, x, y As Integer
+        Dim i, j, centreX, centreY, x, y As Integer
         Dim rPetitesuperieur As Single = 265
         Dim rPetiteinferieur As Single
         If BoxRINF.Text <> "" Then rPetiteinferieur = CSng(BoxRINF.Text) * rPetitesuperieur / 100 Else rPetiteinferieur = 0
         x = 50  'position relative des images
         y = 700
-        teta = x + 250 + rPetitesuperieur
-        teta2 = y - rPetitesuperieur
+        centreX = x + 250 + rPetitesuperieur
+        centreY = y - rPetitesuperieur
 
         For i = 1 To n_choix Step 1        '0 doit être calculé en (1) et 180 aussi mais pas en (2)
             myPath.Reset()
             j = IIf(Form2.CheckBoxSens.Checked = True, n_choix + 1 - i, i)                '(1) permet de construire autant de triangles
-            myPath.AddLine(CSng(teta + rPetiteinferieur * Math.Cos((j - 1) * angle360)), CSng(teta2 - rPetiteinferieur * Math.Sin((j - 1) * angle360)), CSng(teta + rPetitesuperieur * Math.Cos((j - 1) * angle360)), CSng(teta2 - rPetitesuperieur * Math.Sin((j - 1) * angle360)))
-            myPath.AddArc(teta - rPetitesuperieur, teta2 - rPetitesuperieur, 2 * rPetitesuperieur, 2 * rPetitesuperieur, -(j - 1) * angle, -angle)
-            myPath.AddLine(CSng(teta + rPetitesuperieur * Math.Cos(j * angle360)), CSng(teta2 - rPetitesuperieur * Math.Sin(j * angle360)), CSng(teta + rPetiteinferieur * Math.Cos(j * angle360)), CSng(teta2 - rPetiteinferieur * Math.Sin(j * angle360)))
-            myPath.AddArc(teta - rPetiteinferieur, teta2 - rPetiteinferieur, 2 * rPetiteinferieur, 2 * rPetiteinferieur, -j * angle, angle)
+            myPath.AddLine(CSng(centreX + rPetiteinferieur * Math.Cos((j - 1) * angle360)), CSng(centreY - rPetiteinferieur * Math.Sin((j - 1) * angle360)), CSng(centreX + rPetitesuperieur * Math.Cos((j - 1) * angle360)), CSng(centreY - rPetitesuperieur * Math.Sin((j - 1) * angle360)))
+            myPath.AddArc(centreX - rPetitesuperieur, centreY - rPetitesuperieur, 2 * rPetitesuperieur, 2 * rPetitesuperieur, -(j - 1) * angle, -angle)
+            myPath.AddLine(CSng(centreX + rPetitesuperieur * Math.Cos(j * angle360)), CSng(centreY - rPetitesuperieur * Math.Sin(j * angle360)), CSng(centreX + rPetiteinferieur * Math.Cos(j * angle360)), CSng(centreY - rPetiteinferieur * Math.Sin(j * angle360)))
+            myPath.AddArc(centreX - rPetiteinferieur, centreY - rPetiteinferieur, 2 * rPetiteinferieur, 2 * rPetiteinferieur, -j * angle, angle)
             myPath.CloseFigure()
             Dim myBrush As New SolidBrush(Portions(i).Fond)
             g.FillPath(myBrush, myPath)
@@ -457,25 +457,25 @@ Partial Public Class Form1
     End Sub
 
     Private Sub DessinPrintLignes360(ByVal g As Graphics)
-        Dim i, x, y, teta, teta2 As Integer
+        Dim i, x, y, centreX, centreY As Integer
         Dim myPen As Pen = MyPen2
         Dim rPetitesuperieur As Single = 265
         Dim rPetiteinferieur As Single
         If BoxRINF.Text <> "" Then rPetiteinferieur = CSng(BoxRINF.Text) * rPetitesuperieur / 100 Else rPetiteinferieur = 0
         x = 50  'position relative des figures
         y = 700
-        teta = x + 250 + rPetitesuperieur
-        teta2 = y - rPetitesuperieur
-        g.DrawEllipse(myPen, teta - rPetitesuperieur, teta2 - rPetitesuperieur, 2 * rPetitesuperieur, 2 * rPetitesuperieur)
-        If rPetiteinferieur <> 0 Then g.DrawEllipse(myPen, teta - rPetiteinferieur, teta2 - rPetiteinferieur, 2 * rPetiteinferieur, 2 * rPetiteinferieur)
-        If Form2.CheckBoxCentre.Checked = True Then g.DrawEllipse(myPen, teta, teta2, 1, 1)
+        centreX = x + 250 + rPetitesuperieur
+        centreY = y - rPetitesuperieur
+        g.DrawEllipse(myPen, centreX - rPetitesuperieur, centreY - rPetitesuperieur, 2 * rPetitesuperieur, 2 * rPetitesuperieur)
+        If rPetiteinferieur <> 0 Then g.DrawEllipse(myPen, centreX - rPetiteinferieur, centreY - rPetiteinferieur, 2 * rPetiteinferieur, 2 * rPetiteinferieur)
+        If Form2.CheckBoxCentre.Checked = True Then g.DrawEllipse(myPen, centreX, centreY, 1, 1)
         For i = 1 To n_choix Step 1
-            g.DrawLine(myPen, CSng(teta + rPetitesuperieur * Math.Cos(i * angle360)), CSng(teta2 - rPetitesuperieur * Math.Sin(i * angle360)), CSng(teta + rPetiteinferieur * Math.Cos(i * angle360)), CSng(teta2 - rPetiteinferieur * Math.Sin(i * angle360)))
+            g.DrawLine(myPen, CSng(centreX + rPetitesuperieur * Math.Cos(i * angle360)), CSng(centreY - rPetitesuperieur * Math.Sin(i * angle360)), CSng(centreX + rPetiteinferieur * Math.Cos(i * angle360)), CSng(centreY - rPetiteinferieur * Math.Sin(i * angle360)))
         Next  'cette boucle trace les droites
         If Form2.CheckBoxCadre.Checked = True Then
-            ' The width is 2·(teta - x) + 2·CadreX = 1030 + 2·CadreX, symmetric about the centre.
-            ' The bottom edge is at 700 + CadreY.
-            g.DrawRectangle(myPen, x - CadreX, TitreY - CadreY, 2 * teta - 2 * x + 2 * CadreX, y + 2 * CadreY - TitreY)
+            ' The width is 2·(centreX - x) + 2·CadreX = 1030 + 2·CadreX, symmetric about the
+            ' centre. The bottom edge is at 700 + CadreY.
+            g.DrawRectangle(myPen, x - CadreX, TitreY - CadreY, 2 * centreX - 2 * x + 2 * CadreX, y + 2 * CadreY - TitreY)
         End If
     End Sub
 
@@ -483,7 +483,7 @@ Partial Public Class Form1
         Dim angle As Double
         Dim rectangle As RectangleF
         Dim x, y As Double
-        Dim i, j, teta, teta2 As Integer
+        Dim i, j, centreX, centreY As Integer
         Dim R_Lettre As Single    'calcul du rayon de centrage de chaque texte
         Dim rPetitesuperieur, rPetiteinferieur As Single
         Dim MyBrush As SolidBrush
@@ -491,8 +491,8 @@ Partial Public Class Form1
         If BoxRINF.Text <> "" Then rPetiteinferieur = CSng(BoxRINF.Text) * rPetitesuperieur / 100 Else rPetiteinferieur = 0
         x = 50  'position relative des figures
         y = 700
-        teta = x + 250 + rPetitesuperieur
-        teta2 = y - rPetitesuperieur
+        centreX = x + 250 + rPetitesuperieur
+        centreY = y - rPetitesuperieur
 
         For i = 1 To n_choix Step 1
             j = IIf(Form2.CheckBoxSens.Checked = True, n_choix + 1 - i, i)
@@ -505,13 +505,13 @@ Partial Public Class Form1
                 Select Case Form2.CheckBoxpart90.Checked
                     Case Is = False
                         R_Lettre = (rPetiteinferieur + rPetitesuperieur + rectangle.Width) / 2
-                        x = teta + R_Lettre * Math.Cos(angle)
-                        y = teta2 - R_Lettre * Math.Sin(angle)
+                        x = centreX + R_Lettre * Math.Cos(angle)
+                        y = centreY - R_Lettre * Math.Sin(angle)
                         angle -= Math.PI
                     Case Is = True
                         R_Lettre = (rPetiteinferieur + rPetitesuperieur - rectangle.Width) / 2
-                        x = teta + R_Lettre * Math.Cos(angle)
-                        y = teta2 - R_Lettre * Math.Sin(angle)
+                        x = centreX + R_Lettre * Math.Cos(angle)
+                        y = centreY - R_Lettre * Math.Sin(angle)
                 End Select
                 Dim x2 As Double = x - 0.2035 * Taille_Lettres 'correction due au fait que la rotation centre le point bas gauche de la première lettre
                 Dim y2 As Double = y - (Taille_Lettres * 0.2) - rectangle.Height / 2 'sur le point d'origine de la ligne (mais pas en Y)
