@@ -7,7 +7,7 @@ Imports Xunit
 Public Class BoardTests
 
     <Fact>
-    Public Sub J1_start_shows_the_half_disc_of_five_parts()
+    Public Sub Start_shows_the_half_disc_of_five_parts()
         Ui.Run(Sub()
                    Dim f = Demarre()
                    Dim fin = Date.Now.AddSeconds(5)
@@ -33,7 +33,7 @@ Public Class BoardTests
     End Sub
 
     <Fact>
-    Public Sub J2_part_count_follows_the_box_and_its_buttons()
+    Public Sub Part_count_follows_the_box_and_its_buttons()
         Ui.Run(Sub()
                    Dim f = Demarre()
                    f.BoxNombre.Text = "8"
@@ -51,7 +51,7 @@ Public Class BoardTests
     End Sub
 
     <Fact>
-    Public Sub J3_inner_radius_follows_the_box_and_its_buttons()
+    Public Sub Inner_radius_follows_the_box_and_its_buttons()
         Ui.Run(Sub()
                    Dim f = Demarre()
                    f.BoxRINF.Text = "39"
@@ -70,7 +70,7 @@ Public Class BoardTests
     End Sub
 
     <Fact>
-    Public Sub J4_letter_size_redraws_the_texts()
+    Public Sub Letter_size_redraws_the_texts()
         Dim f As Form1 = Nothing
         Ui.Run(Sub()
                    f = Demarre()
@@ -88,7 +88,7 @@ Public Class BoardTests
     End Sub
 
     <Fact>
-    Public Sub J5_printed_title_its_colour_and_size()
+    Public Sub Printed_title_its_colour_and_size()
         Dim f As Form1 = Nothing
         Ui.Run(Sub()
                    f = Demarre()
@@ -113,7 +113,7 @@ Public Class BoardTests
     End Sub
 
     <Fact>
-    Public Sub J6_double_click_writes_the_two_lines_of_the_part_under_the_pointer()
+    Public Sub Double_click_writes_the_two_lines_of_the_part_under_the_pointer()
         Ui.Run(Sub()
                    Demarre()
                    Assert.Equal(0, Compte(Dessine(), Milieu(2), 20, Color.Black))
@@ -131,7 +131,7 @@ Public Class BoardTests
     End Sub
 
     <Fact>
-    Public Sub J7_part_style_from_the_board_menu()
+    Public Sub Part_style_from_the_board_menu()
         Dim f As Form1 = Nothing
         Ui.Run(Sub()
                    f = Demarre()
@@ -166,7 +166,7 @@ Public Class BoardTests
     End Sub
 
     <Fact>
-    Public Sub J8_labels_from_the_chosen_part()
+    Public Sub Labels_from_the_chosen_part()
         Dim f As Form1 = Nothing
         Ui.Run(Sub()
                    f = Demarre()
@@ -178,7 +178,7 @@ Public Class BoardTests
     End Sub
 
     <Fact>
-    Public Sub J9_identity_cards_of_a_part_and_of_the_board()
+    Public Sub Identity_cards_of_a_part_and_of_the_board()
         Ui.Run(Sub()
                    Dim f = Demarre()
                    Souris("MouseDoubleClick", MouseButtons.Left, Milieu(2))
@@ -195,7 +195,7 @@ Public Class BoardTests
     End Sub
 
     <Fact>
-    Public Sub J16_help_shows_its_three_messages()
+    Public Sub Help_shows_its_three_messages()
         Ui.Run(Sub()
                    Demarre().ButtonAide.PerformClick()
                    Assert.Equal(3, Vus.Count)
@@ -204,7 +204,7 @@ Public Class BoardTests
     End Sub
 
     <Fact>
-    Public Sub J17_preferences_redraw_the_board_and_come_back_at_the_next_start()
+    Public Sub Preferences_redraw_the_board_and_come_back_at_the_next_start()
         Dim f As Form1 = Nothing
         Ui.Run(Sub()
                    f = Demarre()
@@ -250,7 +250,7 @@ Public Class BoardTests
     End Sub
 
     <Fact>
-    Public Sub J18_quit_asks_only_for_an_unsaved_board()
+    Public Sub Quit_asks_only_for_an_unsaved_board()
         Dim f As Form1 = Nothing
         Ui.Run(Sub()
                    f = Demarre()

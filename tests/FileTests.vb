@@ -31,7 +31,7 @@ Public Class FileTests
     End Function
 
     <Fact>
-    Public Sub J11_J12_a_saved_board_comes_back_whole()
+    Public Sub A_saved_board_comes_back_whole()
         Dim png = OutputTests.ImageDeTest("planche-j12.png")
         Dim txt = Path.Combine(Path.GetTempPath(), "planche-j12.txt")
         File.Delete(txt)
@@ -87,7 +87,7 @@ Public Class FileTests
     End Sub
 
     <Fact>
-    Public Sub J12_a_missing_image_is_reported_and_the_parts_still_load()
+    Public Sub A_missing_image_is_reported_and_the_parts_still_load()
         Dim png = OutputTests.ImageDeTest("planche-absente.png")
         Dim txt = Path.Combine(Path.GetTempPath(), "planche-absente.txt")
         File.Delete(txt)

@@ -23,7 +23,7 @@ Public Class OutputTests
     End Function
 
     <Fact>
-    Public Sub J10_an_image_inserted_turned_scaled_moved_anchored_and_deleted()
+    Public Sub An_image_inserted_turned_scaled_moved_anchored_and_deleted()
         Dim f As Form1 = Nothing
         Dim png = ImageDeTest("planche-j10.png")
         Ui.Run(Sub()
@@ -83,7 +83,7 @@ Public Class OutputTests
     End Sub
 
     <Fact>
-    Public Sub J13_the_board_saved_as_an_image_in_the_format_of_its_extension()
+    Public Sub The_board_saved_as_an_image_in_the_format_of_its_extension()
         Dim png = Path.Combine(Path.GetTempPath(), "planche-j13.png")
         Dim bmp = Path.Combine(Path.GetTempPath(), "planche-j13.bmp")
         File.Delete(png) : File.Delete(bmp)
@@ -144,7 +144,7 @@ Public Class OutputTests
     End Function
 
     <Fact>
-    Public Sub J14_standard_print_leaves_a_pdf_page_with_the_board_and_perso_prints_from_its_preview()
+    Public Sub Standard_print_leaves_a_pdf_page_with_the_board_and_perso_prints_from_its_preview()
         Dim debut = Date.Now
         Ui.Run(Sub()
                    Dim f = Demarre()
@@ -171,7 +171,7 @@ Public Class OutputTests
     End Sub
 
     <Fact>
-    Public Sub J15_preview_draws_its_page_through_pd_PrintPage_also_after_a_print()
+    Public Sub Preview_draws_its_page_through_pd_PrintPage_also_after_a_print()
         ' after PERSO's printer and page dialogs, the preview draws the board and prints nothing
         Dim noirs = 0
         Dim debut = Date.Now
